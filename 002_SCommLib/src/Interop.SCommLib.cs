@@ -541,5 +541,8 @@ namespace SCommLib
         [TypeLibFunc(TypeLibFuncFlags.FNonBrowsable)]
         [MethodImpl(MethodImplOptions.InternalCall)]
         public virtual extern void set_Output([In(), Out(), MarshalAs(UnmanagedType.Struct)] ref object p0);
+
+        // Events
+        public virtual extern event __SComm_OnCommEventHandler OnComm;
     }
 }

@@ -33,6 +33,10 @@ Partial Friend Class Form1
 
         memo_service_message = ""
         cumul_duree_relais = 0
+        ' A new conversion ends what a card copy left.
+        copie_42 = False
+        copie_pmidi = False
+        signature_copie = ""
 
         Sauve_params_reg()   'enregistrement des paramètres actuels
 

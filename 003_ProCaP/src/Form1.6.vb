@@ -540,15 +540,9 @@ Partial Friend Class Form1
         ' Gère la numérotation automatique des fichiers dans l'ordre alphabetique des répertoires (1/A, 2/B etc ...)
 
 
-        Dim ligne_int As String
         Dim nume_fichier_st As String
         Dim nom_fichier As String
         Dim repert_car_1 As String
-        Dim nume_lig As Integer
-        Dim relevement_n As Integer
-        Dim byte_c(7) As Integer
-        Dim oct_c(7) As String
-        Dim tampon As String
         Dim c_t As String = ""
 
 
@@ -608,14 +602,44 @@ Partial Friend Class Form1
         End If
 
         FileOpen(33, nom_fichier, OpenMode.Binary)
+        Dim titre_morceau As String = ""
+        write_string(zone_carte(titre_morceau), 33)
+
+        FileClose(33)
+
+        If repSurSD.Checked Then
+            FileOpen(44, mesdoc_dir & "\ProCaP II\Fichiers_emulateur\Table_titres.txt", OpenMode.Append)
+            PrintLine(44, repert_car_1 & "/F" & c_t & ".dat      " & titre_morceau & "     " & nom_midi_complet)
+            FileClose(44)
+        Else
+            FileOpen(44, mesdoc_dir & "\ProCaP II\Fichiers_emulateur\Table_titres.txt", OpenMode.Append)
+            PrintLine(44, "F" & c_t & ".dat      " & titre_morceau & "     " & nom_midi_complet)
+            FileClose(44)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The bytes of a card zone, as two-digit hex numbers separated by spaces: signature, line
+    ''' count, the lines of Liste_tran, the P midi table where it applies, the end block and the
+    ''' title (padded, and handed back in titre_morceau). A copied card keeps its own signature.
+    ''' </summary>
+    Function zone_carte(ByRef titre_morceau As String) As String
+        Dim ligne_int As String
+        Dim nume_fichier_st As String
+        Dim nume_lig As Integer
+        Dim relevement_n As Integer
+        Dim byte_c(7) As Integer
+        Dim oct_c(7) As String
+        Dim tampon As String
+        Dim zone As String = ""
 
         ' Création du tampon -------------------------------------------
 
         ligne_int = ""
         ' The signature bytes depend on the mode and P_midi. relevement_n sets how many bytes are
         ' taken from each Liste_tran line: 7 in 42-note mode, 5 otherwise.
-        If mode42.CheckState = System.Windows.Forms.CheckState.Checked Then
-            If Not P_midi Then
+        If mode42.CheckState = System.Windows.Forms.CheckState.Checked Or copie_42 Or copie_pmidi Then
+            If Not (P_midi Or copie_pmidi) Then
                 tampon = "50 50 43 41 50"
             Else
                 tampon = "50 50 43 41 6D"
@@ -629,10 +653,11 @@ Partial Friend Class Form1
             End If
             relevement_n = 5
         End If
-        write_string(tampon, 33)
+        If signature_copie <> "" Then tampon = signature_copie
+        zone &= " " & tampon
 
         ' Relevement du nombre de lignes a 5 chiffres -------------
-        If Not P_midi Then
+        If Not (P_midi Or copie_pmidi) Then
             ' The count is written as five ASCII digits, one byte per digit. Example: 123 gives
             ' "00123", written 30 30 31 32 33. A count above 99999 has six digits, and only the
             ' first five are kept.
@@ -647,7 +672,7 @@ Partial Friend Class Form1
         ' ecriture des 5 octets du nombre de ligne ---------------
 
         tampon = oct_c(0) & " " & oct_c(1) & " " & oct_c(2) & " " & oct_c(3) & " " & oct_c(4)
-        write_string(tampon, 33)
+        zone &= " " & tampon
 
         ' Copie du fichier carte ---------------------------------------
         While nume_lig < Liste_tran.Items.Count()
@@ -670,18 +695,18 @@ Partial Friend Class Form1
 
             ' ecriture du fichier ------------------------------------
 
-            If P_midi Or mode42.CheckState = System.Windows.Forms.CheckState.Checked Then
+            If P_midi Or copie_42 Or copie_pmidi Or mode42.CheckState = System.Windows.Forms.CheckState.Checked Then
                 tampon = oct_c(0) & " " & oct_c(1) & " " & oct_c(2) & " " & oct_c(3) & " " & oct_c(4) & " " & oct_c(5) & " " & oct_c(6)
             Else
                 tampon = oct_c(0) & " " & oct_c(1) & " " & oct_c(2) & " " & oct_c(3) & " " & oct_c(4)
             End If
-            write_string(tampon, 33)
+            zone &= " " & tampon
 
         End While
 
         ' écriture de la table des priorités midi --------------------------
 
-        If P_midi Then
+        If P_midi Or copie_pmidi Then
             ' The 16 channel slots default to 255. Each Liste_prgc line sets one slot, with a
             ' 1-based channel from 1 to 16 in columns 0-4 and the value in columns 6-10.
             Dim tabl_prgm(15) As Integer
@@ -702,7 +727,7 @@ Partial Friend Class Form1
             ' ecriture des priorités midi --------
 
             tampon = "50 50 00 00 00 00 00 00 00 00"
-            write_string(tampon, 33)
+            zone &= " " & tampon
 
             Dim nom_fich_str As String
             Dim canal_prgm As Integer
@@ -712,7 +737,7 @@ Partial Friend Class Form1
                     nom_fich_str = "0" & nom_fich_str
                 End If
 
-                write_string(nom_fich_str, 33)
+                zone &= " " & nom_fich_str
 
                 canal_prgm += 1
                 ' Index 9 is skipped, so 15 bytes are written, for channels 1-9 and 11-16.
@@ -721,11 +746,10 @@ Partial Friend Class Form1
         End If
 
         tampon = "50 50 00 00 00 00 00 00 00 00"
-        write_string(tampon, 33)
+        zone &= " " & tampon
 
         '  traitement du titre du morceau
 
-        Dim titre_morceau As String
         titre_morceau = Titre.Text
         Dim lg_titre As Integer
 
@@ -741,22 +765,12 @@ Partial Friend Class Form1
 
         For compt_car = 0 To 9 Step 1
             nume_fichier_st = CStr(Hex(Asc(titre_morceau.Substring(compt_car, 1))))
-            write_string(nume_fichier_st, 33)
+            zone &= " " & nume_fichier_st
         Next compt_car
 
 
-        FileClose(33)
-
-        If repSurSD.Checked Then
-            FileOpen(44, mesdoc_dir & "\ProCaP II\Fichiers_emulateur\Table_titres.txt", OpenMode.Append)
-            PrintLine(44, repert_car_1 & "/F" & c_t & ".dat      " & titre_morceau & "     " & nom_midi_complet)
-            FileClose(44)
-        Else
-            FileOpen(44, mesdoc_dir & "\ProCaP II\Fichiers_emulateur\Table_titres.txt", OpenMode.Append)
-            PrintLine(44, "F" & c_t & ".dat      " & titre_morceau & "     " & nom_midi_complet)
-            FileClose(44)
-        End If
-    End Sub
+        Return zone.Substring(1)
+    End Function
     Public Sub traite_midi_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles traite_midi.Click
         Dim leftpos As Integer = Me.Location.X + 30
         Dim toppos As Integer = Me.Location.Y - 30
