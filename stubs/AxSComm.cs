@@ -139,13 +139,11 @@ namespace AxSCommLib
             try
             {
                 Lire();
-                // Raised again while the handler takes characters and enough of them wait.
-                while (flux != null && RThreshold > 0 && tampon.Count >= RThreshold)
+                // Once a tick, so that the program sees each answer before the next one.
+                if (RThreshold > 0 && tampon.Count >= RThreshold)
                 {
-                    int avant = tampon.Count;
                     CommEvent = EVENTTYPES.comEvReceive;
                     if (OnComm != null) OnComm(this, EventArgs.Empty);
-                    if (tampon.Count >= avant) break;
                 }
             }
             finally

@@ -112,6 +112,20 @@ Friend Module Banc
     End Sub
 
     ''' <summary>
+    ''' A click on a control that has no button of its own, such as a label.
+    ''' </summary>
+    Public Sub Cliquer(ByVal controle As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(controle, New Object() {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Presses a key with Alt in the window, as the user does for Alt+R, Alt+T, Alt+Z...
+    ''' </summary>
+    Public Sub AltTouche(ByVal fenetre As Form, ByVal touche As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(fenetre, New Object() {New KeyEventArgs(touche Or Keys.Alt)})
+    End Sub
+
+    ''' <summary>
     ''' Lets the windows run for ms milliseconds.
     ''' </summary>
     Public Sub Patienter(ByVal ms As Integer)
