@@ -217,13 +217,12 @@ class Board:
         """Write data (bytes) or read data (a count) at the loaded address."""
         path, size = {ord("F"): (self.flash, FLASH_SIZE),
                       ord("E"): (self.eeprom, EEPROM_SIZE)}.get(memtype, (None, 0))
+        if path is None or self.addr >= size:
+            return b"\xff" * data if isinstance(data, int) else b""
+        ensure_file(path, size)
         if isinstance(data, int):
-            if path is None or self.addr >= size:
-                return b"\xff" * data
             return read_at(path, self.addr, min(data, size - self.addr)).ljust(data, b"\xff")
-        if path is not None and self.addr < size:
-            ensure_file(path, size)
-            write_at(path, self.addr, data[:size - self.addr])
+        write_at(path, self.addr, data[:size - self.addr])
         return b""
 
 

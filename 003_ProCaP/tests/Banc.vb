@@ -16,6 +16,10 @@ Friend Module Banc
     Public ReadOnly Ports As String = Path.Combine(Path.GetTempPath(), "procap_tests_" & Process.GetCurrentProcess().Id)
     Private programmateur As Process
 
+    Sub New()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() ArreterProgrammateur()
+    End Sub
+
     Private Function DemarrerFil() As Thread
         Dim t As New Thread(Sub()
                                 For Each travail In travaux.GetConsumingEnumerable()
@@ -48,19 +52,25 @@ Friend Module Banc
                             Directory.CreateDirectory(Ports)
                             Dim docs As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "ProCaP II")
                             If Not Directory.Exists(docs) Then My.Computer.FileSystem.CopyDirectory(Path.Combine(Racine, "003_ProCaP", "ProCaP II"), docs)
+                            ' The file dialogs of Mono open on the desktop folder.
+                            Directory.CreateDirectory(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "Desktop"))
                             Dim f As ProCaP.Form1 = ProCaP.Form1.DefInstance
-                            ' Each test starts from the default options.
-                            f.pseudoMidi.Checked = False
-                            f.mode42.Checked = False
-                            f.Option32.Checked = False
+                            ' The window is shown, as the user sees it, and each test starts from the default options.
+                            If Not f.Visible Then
+                                f.Show()
+                                Patienter(300)
+                            End If
+                            f.pseudoMidi.CheckState = CheckState.Unchecked
+                            f.mode42.CheckState = CheckState.Unchecked
+                            f.Option32.CheckState = CheckState.Unchecked
                             For Each canal In f.Midi_channel
-                                canal.Checked = False
+                                canal.CheckState = CheckState.Unchecked
                             Next
                             f.separe_note.Text = "0"
                             f.aligne_note.Text = "0"
                             f.gen_fich_emul.Checked = False
                             f.RepSurSD.Checked = False
-                            f.choixa.Checked = True
+                            f.choixa.CheckState = CheckState.Checked
                             If f.SComm1.PortOpen Then f.SComm1.PortOpen = False
                             corps(f)
                         Catch ex As Exception
