@@ -2,6 +2,12 @@
 ''' The operations on the card, against the programmer stand-in and small cards.
 ''' </summary>
 Public Class CarteTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ArreterProgrammateur()
+    End Sub
+
     Private Shared ReadOnly deux_notes As Integer()() = {New Integer() {0, 480, 1, 60, 100}, New Integer() {960, 480, 1, 62, 100}}
 
     Private Shared Function Carte() As Byte()

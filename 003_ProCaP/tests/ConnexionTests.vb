@@ -2,6 +2,12 @@
 ''' The programmer: connecting on the port in `port`, losing it, trying again.
 ''' </summary>
 Public Class ConnexionTests
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ArreterProgrammateur()
+    End Sub
+
     <Fact>
     Public Sub Le_programmateur_est_trouve_sur_son_port_et_pas_sur_un_autre()
         DemarrerProgrammateur(3)
