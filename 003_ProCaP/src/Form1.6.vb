@@ -239,6 +239,7 @@ Partial Friend Class Form1
             ' 178 lines of 5 bytes is the 890-byte demo limit quoted in the message.
             If nb_lignes <= 178 Then
                 service_message.AppendText(vbCrLf & "Taille : " & Str(nb_lignes * 5) & " octets. Cliquer Programmer")
+                programmer.Text = "Programmer"
                 programmer.Enabled = True
             Else
                 service_message.AppendText(vbCrLf & "Morceau trop long (" & Str(nb_lignes * 5) & " octets). Taille max :  890 octets")

@@ -72,9 +72,24 @@ Friend Module Banc
                             f.RepSurSD.Checked = False
                             f.choixa.CheckState = CheckState.Checked
                             If f.SComm1.PortOpen Then f.SComm1.PortOpen = False
-                            corps(f)
+                            ' A window left without an answer is closed, so that the test fails instead of waiting.
+                            Dim garde As New System.Windows.Forms.Timer With {.Interval = 30000}
+                            AddHandler garde.Tick, Sub()
+                                                       For Each modale As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                                           If modale.Modal Then
+                                                               erreur = New Exception("Fenêtre restée sans réponse : " & modale.Text)
+                                                               modale.Close()
+                                                           End If
+                                                       Next
+                                                   End Sub
+                            garde.Start()
+                            Try
+                                corps(f)
+                            Finally
+                                garde.Dispose()
+                            End Try
                         Catch ex As Exception
-                            erreur = ex
+                            If erreur Is Nothing Then erreur = ex
                         End Try
                         fini.Set()
                     End Sub)
@@ -119,6 +134,24 @@ Friend Module Banc
             contenu(i) = octet
         Next
         File.WriteAllBytes(Fichier("carte3.bin"), contenu)
+    End Sub
+
+    ''' <summary>
+    ''' Acts in the next modal window of the given type, as the user does, once it is shown.
+    ''' </summary>
+    Public Sub RepondreFenetre(ByVal type_fenetre As Type, ByVal action As Action(Of Form))
+        Dim minuterie As New System.Windows.Forms.Timer()
+        minuterie.Interval = 50
+        AddHandler minuterie.Tick, Sub()
+                                       For Each f As Form In Application.OpenForms
+                                           If f.GetType() Is type_fenetre AndAlso f.Visible Then
+                                               minuterie.Stop()
+                                               action(f)
+                                               Exit For
+                                           End If
+                                       Next
+                                   End Sub
+        minuterie.Start()
     End Sub
 
     ''' <summary>

@@ -22,16 +22,19 @@ Public Class CarteTests
         f.Ouvre_midi.PerformClick()
     End Sub
 
-    ''' <summary>The zone that write_file_emul and programmer give deux.mid.</summary>
-    Private Shared Function Zone_deux_notes() As Byte()
-        Dim bits As String = ProCaP.inpout.Val2StrBin(400, 11) & New String("0"c, 23) & "1" & New String("0"c, 5) &
+    ''' <summary>The bytes of the four lines of deux.mid, after the given start delay.</summary>
+    Private Shared Function Lignes_deux_notes(ByVal delai As Integer) As Byte()
+        Dim bits As String = ProCaP.inpout.Val2StrBin(delai, 11) & New String("0"c, 23) & "1" & New String("0"c, 5) &
                              ProCaP.inpout.Val2StrBin(120, 11) & New String("0"c, 29) &
                              ProCaP.inpout.Val2StrBin(120, 11) & New String("0"c, 22) & "1" & New String("0"c, 6) &
                              ProCaP.inpout.Val2StrBin(120, 11) & New String("0"c, 29)
+        Return Enumerable.Range(0, 20).Select(Function(i) CByte(ProCaP.inpout.StrBin2Val(bits.Substring(i * 8, 8)))).ToArray()
+    End Function
+
+    ''' <summary>The zone that write_file_emul and programmer give deux.mid.</summary>
+    Private Shared Function Zone_deux_notes() As Byte()
         Dim zone As New List(Of Byte)(Text.Encoding.ASCII.GetBytes("PPCaP00004"))
-        For i As Integer = 0 To bits.Length - 1 Step 8
-            zone.Add(CByte(ProCaP.inpout.StrBin2Val(bits.Substring(i, 8))))
-        Next
+        zone.AddRange(Lignes_deux_notes(400))
         zone.AddRange(New Byte() {&H50, &H50, 0, 0, 0, 0, 0, 0, 0, 0})
         zone.AddRange(Text.Encoding.ASCII.GetBytes("deux.mid  "))
         Return zone.ToArray()
@@ -157,6 +160,36 @@ Public Class CarteTests
                      AltTouche(f, Keys.T)
                      Assert.EndsWith("Modification du titre de A effectuée : Valse     ", f.service_message.Text)
                      Assert.Equal("Valse     ", Text.Encoding.ASCII.GetString(Carte(), 40, 10))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub La_demo_integree_va_dans_l_EEPROM_du_lecteur_dans_ses_890_octets()
+        DemarrerProgrammateur(3)
+        Executer(Sub(f)
+                     f.port.Text = "3"
+                     f.connexion()
+                     f.Option32.CheckState = CheckState.Checked
+                     f.Prog_demo.PerformClick()
+                     Assert.Equal(CheckState.Unchecked, f.Option32.CheckState)
+                     Dim longue(179)() As Integer
+                     For i As Integer = 0 To 179
+                         longue(i) = New Integer() {i * 240, 120, 1, 60, 100}
+                     Next
+                     RepondreFichier(f.OpenFileDialog1, EcrireMidi("longue.mid", longue))
+                     f.Ouvre_midi.PerformClick()
+                     Assert.Contains("Morceau trop long", f.service_message.Text)
+                     Assert.False(f.programmer.Enabled)
+                     RepondreFichier(f.OpenFileDialog1, EcrireMidi("demo.mid", deux_notes))
+                     f.Ouvre_midi.PerformClick()
+                     Assert.EndsWith("Taille :  20 octets. Cliquer Programmer", f.service_message.Text)
+                     f.programmer.PerformClick()
+                     Assert.Contains("Démo intégrée programmée", f.service_message.Text)
+                     ' The line count, then the lines with the demo's own start delay (10 / 0.25).
+                     Dim eeprom As Byte() = File.ReadAllBytes(Fichier("eeprom3.bin"))
+                     Assert.Equal("00004", Text.Encoding.ASCII.GetString(eeprom, 0, 5))
+                     Assert.Equal(Lignes_deux_notes(40), eeprom.Skip(5).Take(20).ToArray())
+                     Assert.Equal(CheckState.Checked, f.Option32.CheckState)
                  End Sub)
     End Sub
 End Class

@@ -1,10 +1,15 @@
 ''' <summary>
 ''' The jobs that need no programmer: converting MIDI files, the optional notes, the
-''' pre-processing, the emulator files, saving back as MIDI, the demo, the about box, Alt+R.
+''' pre-processing, the emulator files, saving back as MIDI, the demo, the about box, Alt+R; then
+''' the rules they rest on.
 ''' </summary>
 Public Class ConversionTests
     Private Shared Function Zeros(ByVal n As Integer) As String
         Return New String("0"c, n)
+    End Function
+
+    Private Shared Function Bin(ByVal valeur As Integer, ByVal nb_bits As Integer) As String
+        Return ProCaP.inpout.Val2StrBin(valeur, nb_bits)
     End Function
 
     ''' <summary>Converts the files through Fichier > Ouvrir fichier Midi, as a user would.</summary>
@@ -27,10 +32,10 @@ Public Class ConversionTests
                      Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
                      ' 11 bits of delay (the start delay 100 / 0.25 first), then slots 28 down to 0.
                      Assert.Equal(New String() {
-                         ProCaP.inpout.Val2StrBin(400, 11) & Zeros(23) & "1" & Zeros(5),
-                         ProCaP.inpout.Val2StrBin(120, 11) & Zeros(29),
-                         ProCaP.inpout.Val2StrBin(120, 11) & Zeros(22) & "1" & Zeros(6),
-                         ProCaP.inpout.Val2StrBin(120, 11) & Zeros(29)}, Lignes(f))
+                         Bin(400, 11) & Zeros(23) & "1" & Zeros(5),
+                         Bin(120, 11) & Zeros(29),
+                         Bin(120, 11) & Zeros(22) & "1" & Zeros(6),
+                         Bin(120, 11) & Zeros(29)}, Lignes(f))
                      Assert.Equal("deux.mid", f.Titre.Text)
                      Assert.Equal("1", f.Text1.Text)
                      Assert.Contains("Taille requise :  30 octets", f.service_message.Text)
@@ -38,6 +43,182 @@ Public Class ConversionTests
                      Dim log As String = File.ReadAllText(Path.Combine(ProCaP.inpout.mesdoc_dir, "ProCaP II", "ProCaP.log"))
                      Assert.Contains("Traitement de : " & Fichier("deux.mid"), log)
                      Assert.Contains(" 2 couples d'événements note-ON/note-OFF retenus", log)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Les_notes_optionnelles_et_les_marques_servent_en_32_notes()
+        Executer(Sub(f)
+                     f.option32N.PerformClick()
+                     Dim options = ProCaP.Form2.DefInstance
+                     options.Text1.Text = "61"
+                     options.Text2.Text = "63"
+                     options.Text3.Text = "0"
+                     options.Check1.CheckState = CheckState.Checked
+                     options.Valider.PerformClick()
+                     Assert.Equal("61", f.note30.Text)
+                     Assert.Equal(CheckState.Checked, f.Check_marque.CheckState)
+                     f.Option32.CheckState = CheckState.Checked
+                     Assert.Equal(New Integer() {61, 63, 0}, ProCaP.inpout.numeros_midi_orgue.Skip(29).Take(3).ToArray())
+                     Ouvrir(f, EcrireMidi("trente.mid", New Integer() {0, 480, 1, 61, 100}))
+                     ' A mark on the first line, then a one-byte delay: 0 and ticks, or 1 and 16 ticks.
+                     Assert.Equal(New String() {"10011010" & "001" & Zeros(29), "0" & Bin(120, 7) & Zeros(32)}, Lignes(f))
+                     ' A new window shows the saved notes and options again.
+                     options.Text3.Text = "65"
+                     ProCaP.Form2.DefInstance.Close()
+                     Assert.Equal("61", ProCaP.Form2.DefInstance.Text1.Text)
+                     Assert.Equal(CheckState.Checked, ProCaP.Form2.DefInstance.Check1.CheckState)
+                     ProCaP.Form2.DefInstance.Check1.CheckState = CheckState.Unchecked
+                     ProCaP.Form2.DefInstance.Close()
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Les_pre_traitements_separent_puis_alignent_les_notes()
+        Executer(Sub(f)
+                     f.traite_midi.PerformClick()
+                     ProCaP.Form8.DefInstance.Text1.Text = "5"
+                     ProCaP.Form8.DefInstance.Text2.Text = "3"
+                     ProCaP.Form8.DefInstance.Valider.PerformClick()
+                     Assert.Equal("5", f.separe_note.Text)
+                     ' C repeated with no gap; D starts 2 steps after E: D is aligned on E.
+                     Ouvrir(f, EcrireMidi("pre.mid", New Integer() {0, 480, 1, 60, 100}, New Integer() {480, 480, 1, 60, 100},
+                                          New Integer() {1920, 480, 1, 64, 100}, New Integer() {1928, 480, 1, 62, 100}))
+                     Dim log As String = File.ReadAllText(Path.Combine(ProCaP.inpout.mesdoc_dir, "ProCaP II", "ProCaP.log"))
+                     Assert.Contains(" 1 séparation effectuée", log)
+                     Assert.Contains(" 1 ré-alignement effectué", log)
+                     Assert.Equal(New String() {
+                         Bin(400, 11) & Zeros(23) & "1" & Zeros(5),
+                         Bin(115, 11) & Zeros(29),
+                         Bin(5, 11) & Zeros(23) & "1" & Zeros(5),
+                         Bin(120, 11) & Zeros(29),
+                         Bin(240, 11) & Zeros(21) & "11" & Zeros(6),
+                         Bin(120, 11) & Zeros(22) & "1" & Zeros(6),
+                         Bin(2, 11) & Zeros(29)}, Lignes(f))
+                     f.separe_note.Text = "0"
+                     f.aligne_note.Text = "0"
+                 End Sub)
+    End Sub
+
+    Private Shared Function Emulateur(ByVal nom As String) As String
+        Return Path.Combine(ProCaP.inpout.mesdoc_dir, "ProCaP II", "Fichiers_emulateur", nom)
+    End Function
+
+    <Fact>
+    Public Sub Les_fichiers_emulateur_vont_dans_un_repertoire_par_initiale()
+        Executer(Sub(f)
+                     If Directory.Exists(Emulateur("V")) Then Directory.Delete(Emulateur("V"), True)
+                     File.Delete(Emulateur("Numeros_fichiers.txt"))
+                     RepondreFenetre(GetType(ProCaP.Form3), Sub(choix)
+                                                                CType(choix, ProCaP.Form3).Option_repertoires.Checked = True
+                                                                CType(choix, ProCaP.Form3).Valider.PerformClick()
+                                                            End Sub)
+                     f.gen_fich_emul.PerformClick()
+                     Assert.True(f.RepSurSD.Checked)
+                     Dim fin = RepondreMessage(DialogResult.OK)
+                     Ouvrir(f, EcrireMidi("valse.mid", deux_notes), EcrireMidi("vive.mid", deux_notes))
+                     Assert.Single(fin)
+                     ' Liste_fichiers is sorted: valse.mid gets F000, vive.mid F001.
+                     Assert.Equal("valse.mid ", Text.Encoding.ASCII.GetString(File.ReadAllBytes(Emulateur("V/F000.dat")), 40, 10))
+                     Assert.Equal("vive.mid  ", Text.Encoding.ASCII.GetString(File.ReadAllBytes(Emulateur("V/F001.dat")), 40, 10))
+                     Assert.Equal("2", File.ReadAllLines(Emulateur("Numeros_fichiers.txt"))(Asc("V") - 65))
+                     Assert.Contains("V/F001.dat      vive.mid        vive.mid", File.ReadAllText(Emulateur("Table_titres.txt")))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Un_fichier_emulateur_a_la_racine_tient_la_zone_de_la_carte()
+        Executer(Sub(f)
+                     f.gen_fich_emul.CheckState = CheckState.Checked
+                     Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
+                     Dim dat As Byte() = File.ReadAllBytes(Emulateur("F9999.dat"))
+                     Dim attendu As New List(Of Byte)(Text.Encoding.ASCII.GetBytes("PPCaP00004"))
+                     For Each ligne In Lignes(f)
+                         For i As Integer = 0 To 32 Step 8
+                             attendu.Add(CByte(ProCaP.inpout.StrBin2Val(ligne.Substring(i, 8))))
+                         Next
+                     Next
+                     attendu.AddRange(New Byte() {&H50, &H50, 0, 0, 0, 0, 0, 0, 0, 0})
+                     attendu.AddRange(Text.Encoding.ASCII.GetBytes("deux.mid  "))
+                     Assert.Equal(attendu.ToArray(), dat)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Le_morceau_sauve_en_midi_se_relit_avec_les_memes_notes()
+        Executer(Sub(f)
+                     Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
+                     Dim avant = Lignes(f)
+                     Dim sauve As String = Fichier("deux_PPCaP.mid")
+                     File.Delete(sauve)
+                     RepondreFichier(f.SaveFileDialog1, sauve)
+                     f.Sauve_midi.PerformClick()
+                     Assert.EndsWith("Sauvegarde midi terminée", f.service_message.Text)
+                     Ouvrir(f, sauve)
+                     Assert.Equal(avant, Lignes(f))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub A_propos_et_Alt_R_donnent_la_version_et_la_duree_des_relais()
+        Executer(Sub(f)
+                     Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
+                     Dim messages = RepondreMessage(DialogResult.OK)
+                     AltTouche(f, Keys.R)
+                     Assert.Equal("Durée d'action totale ramenée à 1 relais =  1 secondes" & vbCrLf, messages.Single())
+                     f.Apropos1.PerformClick()
+                     Assert.Equal(f.Text, ProCaP.My.Forms.Form7.Label1.Text)
+                     ProCaP.My.Forms.Form7.Close()
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub En_42_notes_une_ligne_tient_45_notes()
+        Executer(Sub(f)
+                     f.mode42.CheckState = CheckState.Checked
+                     Ouvrir(f, EcrireMidi("q.mid", New Integer() {0, 480, 1, 49, 100}, New Integer() {0, 480, 1, 60, 100}))
+                     ' 49 is slot 0, 60 slot 21 (the 29-note scale from slot 16).
+                     Assert.Equal(Bin(400, 11) & Zeros(23) & "1" & Zeros(20) & "1", Lignes(f)(0))
+                     Assert.Contains("Taille requise :  24 octets", f.service_message.Text)
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Le_canal_10_seul_joue_les_percussions_en_42_notes()
+        Executer(Sub(f)
+                     f.Midi_channel(9).CheckState = CheckState.Checked
+                     Assert.Equal(CheckState.Checked, f.mode42.CheckState)
+                     Ouvrir(f, EcrireMidi("tambour.mid", New Integer() {0, 480, 10, 36, 100}, New Integer() {0, 480, 1, 60, 100}))
+                     Assert.StartsWith("Pc", f.Titre.Text)
+                     ' Bass drum 36 is slot 17; the note on channel 1 is left out.
+                     Assert.Equal(Bin(400, 11) & Zeros(27) & "1" & Zeros(17), Lignes(f)(0))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Au_dela_de_2047_pas_des_lignes_de_bourrage_repetent_l_etat()
+        Executer(Sub(f)
+                     ' Ten seconds between the two notes: 2400 steps, 2047 then 353.
+                     Ouvrir(f, EcrireMidi("loin.mid", New Integer() {0, 480, 1, 60, 100}, New Integer() {10080, 480, 1, 62, 100}))
+                     Assert.Equal(New String() {
+                         Bin(400, 11) & Zeros(23) & "1" & Zeros(5),
+                         Bin(120, 11) & Zeros(29),
+                         Bin(2047, 11) & Zeros(29),
+                         Bin(353, 11) & Zeros(22) & "1" & Zeros(6),
+                         Bin(120, 11) & Zeros(29)}, Lignes(f))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub En_P_midi_les_evenements_sont_codes_en_lignes_de_7_octets()
+        Executer(Sub(f)
+                     f.pseudoMidi.CheckState = CheckState.Checked
+                     Assert.Equal(CheckState.Checked, f.mode42.CheckState)
+                     Ouvrir(f, EcrireMidi("pm.mid", deux_notes))
+                     ' Delay 400 in two bytes, channel byte (128 + velocity 100 to 16 + channel 0),
+                     ' note + 128 for a start; then the end: one byte of delay, 128, the note.
+                     Assert.Equal(Bin(3, 8) & "0" & Bin(16, 7) & Bin(224, 8) & Bin(60 + 128, 8) & Bin(120, 8) & Bin(128, 8) & Bin(60, 8), Lignes(f)(0))
+                     Assert.Contains("Taille requise :  13 octets", f.service_message.Text)
                  End Sub)
     End Sub
 End Class
