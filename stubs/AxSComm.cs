@@ -3,9 +3,11 @@
 // hosts). This plain control keeps the wrapper's name and the members the program calls, and
 // hands the serial work on to the device file of the port: COM<n> in the ports folder named by
 // PROCAP_PORTS (default: <temp>/procap_ports). Mono's SerialPort cannot open a pseudo-terminal,
-// so the file itself is read and written, in raw mode set by stty. Characters are bytes 0-255
-// (Latin-1). OnComm is raised on the form's thread with CommEvent = comEvReceive while at least
-// RThreshold characters wait.
+// so the file itself is read (by a thread of its own) and written, in raw mode set by stty.
+// Characters are bytes 0-255 (Latin-1). OnComm is raised on the form's thread with CommEvent =
+// comEvReceive when RThreshold characters have arrived, then at each tick of its own while at
+// least RThreshold wait, once at most between two ticks: the program sees each OnComm's
+// characters before the next.
 namespace AxSCommLib
 {
     using System;
@@ -14,6 +16,7 @@ namespace AxSCommLib
     using System.Diagnostics;
     using System.IO;
     using System.Text;
+    using System.Threading;
     using System.Windows.Forms;
     using SCommLib;
 
@@ -21,17 +24,20 @@ namespace AxSCommLib
     public class AxSComm : Control, ISupportInitialize
     {
         private static readonly Encoding latin1 = Encoding.GetEncoding(28591);
-        private readonly Timer scrutation = new Timer();
+        private readonly System.Windows.Forms.Timer scrutation = new System.Windows.Forms.Timer();
         private readonly List<byte> tampon = new List<byte>();
-        private FileStream flux;
-        private bool dansOnComm;
+        private FileStream flux, sortie;
+        private Thread lecteur;
+        private volatile bool fermeture;
+        private bool dansOnComm, leve;
+        private int arrivees, servies;
 
         public event EventHandler OnComm;
 
         public AxSComm()
         {
             scrutation.Interval = 1;
-            scrutation.Tick += (s, e) => Scruter();
+            scrutation.Tick += (s, e) => Scruter(0);
         }
 
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
@@ -70,19 +76,26 @@ namespace AxSCommLib
                 {
                     string nom = CommName;
                     if (!File.Exists(nom)) throw new IOException("Port COM" + CommPort + " introuvable");
-                    // raw, no echo, and a read that returns at once with what is there.
-                    Process stty = Process.Start(new ProcessStartInfo("stty", "-F \"" + nom + "\" raw -echo min 0 time 0") { UseShellExecute = false });
+                    // raw, no echo, and a read that gives up after a tenth of a second.
+                    Process stty = Process.Start(new ProcessStartInfo("stty", "-F \"" + nom + "\" raw -echo min 0 time 1") { UseShellExecute = false });
                     stty.WaitForExit();
-                    flux = new FileStream(nom, FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1);
-                    tampon.Clear();
+                    flux = new FileStream(nom, FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1);
+                    sortie = new FileStream(nom, FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1);
+                    lock (tampon) tampon.Clear();
+                    fermeture = false;
+                    lecteur = new Thread(Lire) { IsBackground = true };
+                    lecteur.Start();
                     scrutation.Start();
                 }
                 else
                 {
                     scrutation.Stop();
+                    fermeture = true;
+                    lecteur.Join();
                     flux.Dispose();
+                    sortie.Dispose();
                     flux = null;
-                    tampon.Clear();
+                    lock (tampon) tampon.Clear();
                 }
             }
         }
@@ -90,8 +103,8 @@ namespace AxSCommLib
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
         public virtual short InBufferCount
         {
-            get { Lire(); return (short)Math.Min(tampon.Count, short.MaxValue); }
-            set { if (value == 0) tampon.Clear(); }
+            get { lock (tampon) return (short)Math.Min(tampon.Count, short.MaxValue); }
+            set { if (value == 0) lock (tampon) tampon.Clear(); }
         }
 
         /// <summary>Takes InputLen characters (all of them when InputLen is 0) from the buffer.</summary>
@@ -100,11 +113,13 @@ namespace AxSCommLib
         {
             get
             {
-                Lire();
-                int n = InputLen == 0 ? tampon.Count : Math.Min((int)InputLen, tampon.Count);
-                string s = latin1.GetString(tampon.ToArray(), 0, n);
-                tampon.RemoveRange(0, n);
-                return s;
+                lock (tampon)
+                {
+                    int n = InputLen == 0 ? tampon.Count : Math.Min((int)InputLen, tampon.Count);
+                    string s = latin1.GetString(tampon.ToArray(), 0, n);
+                    tampon.RemoveRange(0, n);
+                    return s;
+                }
             }
         }
 
@@ -116,32 +131,51 @@ namespace AxSCommLib
             {
                 if (flux == null) throw new InvalidOperationException("Port fermé");
                 byte[] octets = latin1.GetBytes(Convert.ToString(value));
-                flux.Write(octets, 0, octets.Length);
-                flux.Flush();
+                sortie.Write(octets, 0, octets.Length);
+                sortie.Flush();
             }
         }
 
+        /// <summary>The reading thread: what arrives goes to the buffer, and OnComm is asked for.</summary>
         private void Lire()
         {
-            if (flux == null) return;
             byte[] lu = new byte[4096];
-            int n;
-            while ((n = flux.Read(lu, 0, lu.Length)) > 0)
+            while (!fermeture)
             {
-                for (int i = 0; i < n; i++) tampon.Add(lu[i]);
+                int n;
+                try { n = flux.Read(lu, 0, lu.Length); }
+                catch (IOException) { return; }
+                if (n == 0) continue;
+                int arrivee = 0;
+                lock (tampon)
+                {
+                    if (tampon.Count < RThreshold) arrivee = ++arrivees;
+                    for (int i = 0; i < n; i++) tampon.Add(lu[i]);
+                }
+                if (arrivee > 0 && IsHandleCreated) BeginInvoke(new Action<int>(Scruter), arrivee);
             }
         }
 
-        private void Scruter()
+        /// <summary>
+        /// Raises OnComm for an arrival not served yet (arrivee), or at a tick (0) when none was
+        /// raised since the last one.
+        /// </summary>
+        private void Scruter(int arrivee)
         {
+            if (arrivee == 0 && leve)
+            {
+                leve = false;
+                return;
+            }
+            if (arrivee > 0 && arrivee <= servies) return;
             if (dansOnComm || flux == null) return;
             dansOnComm = true;
             try
             {
-                Lire();
-                // Once a tick, so that the program sees each answer before the next one.
-                if (RThreshold > 0 && tampon.Count >= RThreshold)
+                if (RThreshold > 0 && InBufferCount >= RThreshold)
                 {
+                    leve = true;
+                    lock (tampon) servies = arrivees;
                     CommEvent = EVENTTYPES.comEvReceive;
                     if (OnComm != null) OnComm(this, EventArgs.Empty);
                 }
@@ -157,7 +191,7 @@ namespace AxSCommLib
             if (disposing)
             {
                 scrutation.Dispose();
-                if (flux != null) flux.Dispose();
+                if (flux != null) PortOpen = false;
             }
             base.Dispose(disposing);
         }

@@ -109,19 +109,23 @@ Partial Friend Class Form1
     End Function
 
     ''' <summary>
-    ''' Sends cde and returns the nb characters of the answer, the acknowledgement letter that came
-    ''' instead, or what came before the board fell silent.
+    ''' Sends cde and returns the nb characters of the answer, the acknowledgement letter (A to F,
+    ''' unless num_only) that came instead, or what came before the board fell silent. The
+    ''' characters are taken as they arrive, in lect_carte mode.
     ''' </summary>
     Function commande(ByVal cde As String, ByVal nb As Integer) As String
         Dim reponse As String = ""
         SComm1.InBufferCount = 0
+        lect_carte = True
+        SComm1.InputLen = 0
         SComm1.Output = cde
         Do While reponse.Length < nb
-            Dim c As String = attente_car()
-            If c = "" Then Exit Do
-            reponse &= c
-            If Not ret_num Then Exit Do
+            ack_read = False
+            If Not attente(Function() ack_read) Then Exit Do
+            reponse &= If(copie_42 Or copie_pmidi, sdata_read7, sdata_read)
+            If Not num_only And "ABCDEF".Contains(reponse(0)) Then Exit Do
         Loop
+        Def_params_port()
         Return reponse
     End Function
 
@@ -136,19 +140,19 @@ Partial Friend Class Form1
     End Function
 
     ''' <summary>
-    ''' Reads nb bytes from adresse, in records of 5 bytes (7 when copie_42 or copie_pmidi) as
-    ''' SComm1_OnComm takes them; a short result means the board fell silent.
+    ''' Reads nb bytes from adresse, one record of 5 bytes (7 when copie_42 or copie_pmidi) a
+    ''' command, as SComm1_OnComm takes them; a short result means the board fell silent.
     ''' </summary>
     Function lire_memoire(ByVal memoire As String, ByVal adresse As Integer, ByVal nb As Integer) As String
         Dim lu As String = ""
         SComm1.InBufferCount = 0
         lect_carte = True
-        SComm1.Output = "R" & memoire & Format(adresse, "00000") & Format(nb, "00000")
         Do While lu.Length < nb
             Dim taille_rec As Integer = Math.Min(If(copie_42 Or copie_pmidi, 7, 5), nb - lu.Length)
             SComm1.InputLen = CShort(taille_rec)
             SComm1.RThreshold = CShort(taille_rec)
             ack_read = False
+            SComm1.Output = "R" & memoire & Format(adresse + lu.Length, "00000") & Format(taille_rec, "00000")
             If Not attente(Function() ack_read) Then Exit Do
             lu &= If(copie_42 Or copie_pmidi, sdata_read7, sdata_read)
         Loop

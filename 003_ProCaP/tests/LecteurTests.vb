@@ -18,6 +18,7 @@ Public Class LecteurTests
         f.port.Text = "3"
         f.connexion()
         f.fenetre_params.PerformClick()
+        Assert.EndsWith("Paramètres du lecteur lus", f.service_message.Text)
     End Sub
 
     Private Shared Function Neuve() As Byte()
