@@ -71,6 +71,7 @@ Friend Module Banc
                             f.gen_fich_emul.Checked = False
                             f.RepSurSD.Checked = False
                             f.choixa.CheckState = CheckState.Checked
+                            f.service_message.Clear()
                             If f.SComm1.PortOpen Then f.SComm1.PortOpen = False
                             ' A window left without an answer is closed, so that the test fails instead of waiting.
                             Dim garde As New System.Windows.Forms.Timer With {.Interval = 30000}
