@@ -67,16 +67,16 @@ Partial Friend Class Form1
             Dim longueur As Integer = longueur_zone(entete)
             Dim nom_zone As Label = If(zone_b, Form4.DefInstance.LabelB42, Form4.DefInstance.LabelA42)
             Dim titre_zone As Label = If(zone_b, Form4.DefInstance.titredeB, Form4.DefInstance.titredeA)
-            nom_zone.Text = If(zone_b, "B", "A") & " :"
             If longueur < 0 Then
                 titre_zone.Text = "(vide)"
                 libre += taille \ 2
             Else
                 titre_zone.Text = lire_memoire("C", debut + longueur + 10, 10)
-                If entete.Substring(3, 2) = "Am" Then nom_zone.Text = If(zone_b, "B", "A") & "(P midi) :"
-                If entete.Substring(3, 2) = "AP" Then nom_zone.Text = If(zone_b, "B", "A") & "(42) :"
             End If
-            nom_zone.Visible = True
+            ' A 42-note or P midi zone is named over its title.
+            Dim zone_42 As Boolean = longueur >= 0 AndAlso entete.Substring(3, 1) = "A"
+            nom_zone.Visible = zone_42
+            If zone_42 Then nom_zone.Text = If(zone_b, "B", "A") & If(entete.Substring(3, 2) = "Am", "(P midi) : ", "(42) : ") & titre_zone.Text
         Next
         Form4.DefInstance.Reste.Text = If(libre = 0, "La carte est complète", "Place libre : " & libre & " octets")
         Form4.DefInstance.Reste.Visible = True

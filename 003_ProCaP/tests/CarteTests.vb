@@ -115,7 +115,19 @@ Public Class CarteTests
                      Assert.Equal("Taille de la carte : 1024 octets", infos.Taille_carte.Text)
                      Assert.Equal("deux.mid  ", infos.titredeA.Text)
                      Assert.Equal("(vide)", infos.titredeB.Text)
+                     Assert.False(infos.LabelA42.Visible)
                      Assert.Equal("Place libre : 512 octets", infos.Reste.Text)
+                     infos.Close()
+                     ' The same tune in 42 notes in zone B.
+                     f.mode42.CheckState = CheckState.Checked
+                     f.choixb.CheckState = CheckState.Checked
+                     f.programmer.PerformClick()
+                     f.programmer.PerformClick()
+                     f.Infos_carte.PerformClick()
+                     infos = ProCaP.Form4.DefInstance
+                     Assert.True(infos.LabelB42.Visible)
+                     Assert.Equal("B(42) : deux.mid  ", infos.LabelB42.Text)
+                     Assert.Equal("La carte est complète", infos.Reste.Text)
                      infos.Close()
                  End Sub)
     End Sub
