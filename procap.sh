@@ -30,7 +30,9 @@ case "${1:-}" in
     port="${2:-3}"
     python3 stubs/programmer.py --port "$port" & programmateur=$!
     trap 'kill $programmateur 2>/dev/null' EXIT
-    sleep 1
+    for i in $(seq 50); do
+      [ -e "${PROCAP_PORTS:-${TMPDIR:-/tmp}/procap_ports}/COM$port" ] && break; sleep 0.1
+    done
     if [ -n "${DISPLAY:-}" ]; then lanceur=(); else lanceur=(xvfb-run -a); fi
     MONO_IOMAP=all "${lanceur[@]}" mono 003_ProCaP/src/bin/Debug/net48/ProCaP.exe
     ;;

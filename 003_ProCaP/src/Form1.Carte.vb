@@ -117,6 +117,7 @@ Partial Friend Class Form1
         If programmer.Text = "Rafraichir" Then
             skip_dialogue = True
             trait_midi()
+            skip_dialogue = False
             Exit Sub
         End If
         Dim octets As String = ""
