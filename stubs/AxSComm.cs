@@ -5,9 +5,8 @@
 // PROCAP_PORTS (default: <temp>/procap_ports). Mono's SerialPort cannot open a pseudo-terminal,
 // so the file itself is read (by a thread of its own) and written, in raw mode set by stty.
 // Characters are bytes 0-255 (Latin-1). OnComm is raised on the form's thread with CommEvent =
-// comEvReceive when RThreshold characters have arrived, then at each tick of its own while at
-// least RThreshold wait, once at most between two ticks: the program sees each OnComm's
-// characters before the next.
+// comEvReceive when characters arrive, and at each tick of its own, while at least RThreshold
+// characters wait.
 namespace AxSCommLib
 {
     using System;
@@ -29,15 +28,14 @@ namespace AxSCommLib
         private FileStream flux, sortie;
         private Thread lecteur;
         private volatile bool fermeture;
-        private bool dansOnComm, leve;
-        private int arrivees, servies;
+        private bool dansOnComm;
 
         public event EventHandler OnComm;
 
         public AxSComm()
         {
-            scrutation.Interval = 1;
-            scrutation.Tick += (s, e) => Scruter(0);
+            scrutation.Interval = 10;
+            scrutation.Tick += (s, e) => Scruter();
         }
 
         [Browsable(false), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)]
@@ -146,36 +144,19 @@ namespace AxSCommLib
                 try { n = flux.Read(lu, 0, lu.Length); }
                 catch (IOException) { return; }
                 if (n == 0) continue;
-                int arrivee = 0;
-                lock (tampon)
-                {
-                    if (tampon.Count < RThreshold) arrivee = ++arrivees;
-                    for (int i = 0; i < n; i++) tampon.Add(lu[i]);
-                }
-                if (arrivee > 0 && IsHandleCreated) BeginInvoke(new Action<int>(Scruter), arrivee);
+                lock (tampon) for (int i = 0; i < n; i++) tampon.Add(lu[i]);
+                if (IsHandleCreated) BeginInvoke(new Action(Scruter));
             }
         }
 
-        /// <summary>
-        /// Raises OnComm for an arrival not served yet (arrivee), or at a tick (0) when none was
-        /// raised since the last one.
-        /// </summary>
-        private void Scruter(int arrivee)
+        private void Scruter()
         {
-            if (arrivee == 0 && leve)
-            {
-                leve = false;
-                return;
-            }
-            if (arrivee > 0 && arrivee <= servies) return;
             if (dansOnComm || flux == null) return;
             dansOnComm = true;
             try
             {
                 if (RThreshold > 0 && InBufferCount >= RThreshold)
                 {
-                    leve = true;
-                    lock (tampon) servies = arrivees;
                     CommEvent = EVENTTYPES.comEvReceive;
                     if (OnComm != null) OnComm(this, EventArgs.Empty);
                 }
