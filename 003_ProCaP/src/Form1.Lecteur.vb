@@ -32,10 +32,8 @@ Partial Friend Class Form1
     ''' Affiche la version du lecteur dans service_message.
     ''' </summary>
     Public Sub Version_softs_click()
-        num_only = True
-        Dim version As String = commande("V", long_version)
-        num_only = False
-        If version.Length = long_version Then
+        Dim version As String = version_lecteur()
+        If version <> "" Then
             service_message.AppendText(vbCrLf & "Version du lecteur : " & version)
         Else
             service_message.AppendText(vbCrLf & "Le lecteur ne donne pas sa version")

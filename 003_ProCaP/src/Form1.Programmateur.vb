@@ -50,10 +50,7 @@ Partial Friend Class Form1
         Catch
         End Try
         If SComm1.PortOpen Then
-            num_only = True
-            Dim version As String = commande("V", long_version)
-            num_only = False
-            If version.Length = long_version Then
+            If version_lecteur() <> "" Then
                 connexion_on()
                 Exit Sub
             End If
@@ -127,6 +124,16 @@ Partial Friend Class Form1
         Loop
         Def_params_port()
         Return reponse
+    End Function
+
+    ''' <summary>
+    ''' The board's version text (letters A to F there are text), "" when it does not answer.
+    ''' commande ends with Def_params_port, which sets num_only back.
+    ''' </summary>
+    Function version_lecteur() As String
+        num_only = True
+        Dim version As String = commande("V", long_version)
+        Return If(version.Length = long_version, version, "")
     End Function
 
     ''' <summary>
