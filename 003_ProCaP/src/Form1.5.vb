@@ -120,7 +120,16 @@ Partial Friend Class Form1
 
         service_message.AppendText(vbCrLf & "Désassemblage du fichier midi")
         '*** appel de la routine de traitement midi
-        Call PP_MidiD()
+        Try
+            Call PP_MidiD()
+        Catch When p_rc <> 0
+            ' A file that is not MIDI, or is cut short, ends its batch here with the parser's word.
+            service_message.AppendText(vbCrLf & p_msg)
+            Me.Cursor = Cursors.Default
+            skip_dialogue = False
+            gene_multifich_emul = False
+            Return
+        End Try
         '*** assemblage des événements externes (Timbre sur fichier LI ou Control changes sur fichiers PMidi)
         Liste1.Items.Clear() 'efface la ressource ajoutée lors de la dernière passe
         Liste_prgc.Items.Clear()  'efface la liste des program change rencontrés

@@ -125,6 +125,7 @@ Partial Friend Class Form1
 			nom_f_midi = SaveFileDialog1.FileName
 			' File number 13 is the one write_string and write_string_nb_oct are called with.
 			FileOpen(13, nom_f_midi, OpenMode.Binary, OpenAccess.Default, OpenShare.Default, -1)
+			ad_fich_midi = 0
 			Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 			Dim decal As Integer
 			' decal picks the record layout and the first mask position compared; with 4, the
@@ -183,11 +184,13 @@ Partial Friend Class Form1
 					duree_org = inpout.StrBin2Val(bits) + delta_orgue
 				Else
 					bits = num_dernier_enrg.Substring(1, 7)
-					duree_org = inpout.StrBin2Val(bits) + delta_orgue
-					' In the 32-position layout the first character flags a duration scaled by 16.
+					duree_org = inpout.StrBin2Val(bits)
+					' In the 32-position layout the first character flags a duration scaled by 16;
+					' the carried delay is already in ticks.
 					If Val(num_dernier_enrg.Substring(0, 1)) = 1.0# Then
 						duree_org = duree_org * 16.0
 					End If
+					duree_org = duree_org + delta_orgue
 				End If
 
 				valtotab = inpout.Val2StrBin(CInt(duree_org), 14)

@@ -16,7 +16,7 @@ Module MidiD
     Dim p_klhelp As Integer
     Dim p_dispupdate As Integer
     Dim p_dispprint As Integer
-    Dim p_rc As Integer
+    Public p_rc As Integer
     Dim p_tempo As Integer
     Dim p_listtempo As Integer
     Dim p_listnoton As Integer
@@ -35,7 +35,7 @@ Module MidiD
     Dim p_tran3s As String = ""
     Dim p_text As String = ""
     Dim p_record As String = ""
-    Dim p_msg As String = ""
+    Public p_msg As String = ""
     Dim p_pedaal As String = ""
 
     Dim i, c, int1, long1, int2, long2, int3, long3 As Integer
@@ -108,7 +108,7 @@ Module MidiD
     ''' <summary>
     ''' Parses p_filein and adds one record per event to Liste_tran, then a HEAD record with the
     ''' song length and an ENDF record. The error subs report an outcome through p_rc (1..7) and
-    ''' p_msg.
+    ''' p_msg, and end the parse.
     ''' </summary>
     Public Sub PP_MidiD()
         nootnaam(0) = "C"
@@ -683,37 +683,44 @@ Module MidiD
     End Sub
 
     ''' <summary>
-    ''' Each err sub sets p_rc and p_msg, closes the files and returns to its caller.
+    ''' Each err sub sets p_rc and p_msg, closes the files and ends the parse with an exception,
+    ''' which trait_midi catches.
     ''' </summary>
     Private Sub err1_sub()
         p_msg = "*** Midifile corrupt, unexpected EOF." & Environment.NewLine & "    Events processed until loc hex: " & midipointsav.ToString("X")
         p_rc = 1
         vertaal_einde_sub()
+        Throw New IO.InvalidDataException(p_msg)
     End Sub
     Private Sub err2_sub()
         p_msg = "Midifile corrupt, deltatime invalid format." & Environment.NewLine & "    Events processed until loc hex: " & midipointsav.ToString("X")
         p_rc = 2
         vertaal_einde_sub()
+        Throw New IO.InvalidDataException(p_msg)
     End Sub
     Private Sub err3_sub()
         p_msg = "Midifile corrupt, running status error. " & Environment.NewLine & "    Events processed until loc hex: " & midipointsav.ToString("X")
         p_rc = 3
         vertaal_einde_sub()
+        Throw New IO.InvalidDataException(p_msg)
     End Sub
     Private Sub err5_sub()
         p_msg = "Midifile corrupt: header MThd not in file."
         p_rc = 5
         vertaal_einde_sub()
+        Throw New IO.InvalidDataException(p_msg)
     End Sub
     Private Sub err6_sub()
         p_msg = "Midifile corrupt, header MTrk not in file."
         p_rc = 6
         vertaal_einde_sub()
+        Throw New IO.InvalidDataException(p_msg)
     End Sub
     Private Sub err7_sub()
         p_msg = "More than 999 tempochanges. cannot continue processinf."
         p_rc = 7
         vertaal_einde_sub()
+        Throw New IO.InvalidDataException(p_msg)
     End Sub
     ''' <summary>
     ''' A note ends only when its last open note-on is released and the channel's sustain pedal is

@@ -154,8 +154,49 @@ Public Class ConversionTests
                      RepondreFichier(f.SaveFileDialog1, sauve)
                      f.Sauve_midi.PerformClick()
                      Assert.EndsWith("Sauvegarde midi terminée", f.service_message.Text)
+                     ' A second save in the session gives the same bytes.
+                     Dim encore As String = Fichier("encore.mid")
+                     File.Delete(encore)
+                     RepondreFichier(f.SaveFileDialog1, encore)
+                     f.Sauve_midi.PerformClick()
+                     Assert.Equal(File.ReadAllBytes(sauve), File.ReadAllBytes(encore))
                      Ouvrir(f, sauve)
                      Assert.Equal(avant, Lignes(f))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub En_32_notes_le_morceau_sauve_en_midi_garde_ses_temps()
+        Executer(Sub(f)
+                     f.Option32.CheckState = CheckState.Checked
+                     ' C for 1.5 s; the same C on channel 2 gives two lines that change nothing, whose
+                     ' 75 steps carry into the end's line of 16-step units (18 x 16).
+                     Ouvrir(f, EcrireMidi("lent.mid", New Integer() {0, 1440, 1, 60, 100}, New Integer() {240, 60, 2, 60, 100}))
+                     Assert.Equal("1" & Bin(18, 7) & Zeros(32), Lignes(f)(3))
+                     Dim sauve As String = Fichier("lent_PPCaP.mid")
+                     File.Delete(sauve)
+                     RepondreFichier(f.SaveFileDialog1, sauve)
+                     f.Sauve_midi.PerformClick()
+                     Ouvrir(f, sauve)
+                     ' The end comes 75 + 288 steps after the start: 23 units of 16.
+                     Assert.Equal(New String() {"1" & Bin(25, 7) & Zeros(26) & "1" & Zeros(5), "1" & Bin(23, 7) & Zeros(32)}, Lignes(f))
+                 End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Un_fichier_qui_n_est_pas_midi_est_refuse_et_le_suivant_se_convertit()
+        Executer(Sub(f)
+                     Dim texte As String = Fichier("texte.mid")
+                     File.WriteAllText(texte, "Ceci n'est pas un fichier midi")
+                     Ouvrir(f, texte)
+                     Assert.EndsWith("Midifile corrupt: header MThd not in file.", f.service_message.Text)
+                     Dim coupe As String = Fichier("coupe.mid")
+                     File.WriteAllBytes(coupe, File.ReadAllBytes(EcrireMidi("deux.mid", deux_notes)).Take(60).ToArray())
+                     Ouvrir(f, coupe)
+                     Assert.Contains("*** Midifile corrupt, unexpected EOF.", f.service_message.Text)
+                     Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
+                     Assert.Equal(4, Lignes(f).Length)
+                     Assert.Equal("deux.mid", f.Titre.Text)
                  End Sub)
     End Sub
 
