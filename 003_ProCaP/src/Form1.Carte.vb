@@ -183,6 +183,12 @@ Partial Friend Class Form1
         signature_copie = signature_copie.Substring(1)
         copie_pmidi = entete.Substring(3, 2) = "Am"
         copie_42 = entete.Substring(3, 2) = "AP"
+        ' The boxes follow the copied layout, as zone_carte and the MIDI save read them; their
+        ' handlers rebuild the note table. Programmer stays off meanwhile, so none asks for Rafraichir.
+        programmer.Enabled = False
+        pseudoMidi.CheckState = If(copie_pmidi, CheckState.Checked, CheckState.Unchecked)
+        mode42.CheckState = If(copie_42 Or copie_pmidi, CheckState.Checked, CheckState.Unchecked)
+        Option32.CheckState = If(entete.Substring(3, 2) = "ap", CheckState.Checked, CheckState.Unchecked)
         Dim taille_rec As Integer = If(copie_42 Or copie_pmidi, 7, 5)
         service_message.AppendText(vbCrLf & "Lecture du morceau " & If(choixb.Checked, "B", "A"))
         Dim donnees As String = lire_memoire("C", debut + 10, longueur + 10)
@@ -229,6 +235,8 @@ Partial Friend Class Form1
     End Sub
 
     Sub demande_titres()
+        Titre_A_lu = ""
+        Titre_B_lu = ""
         Dim taille As Integer = carte_presente()
         If taille = 0 Then Exit Sub
         Titre_A_lu = lire_titre(0)

@@ -148,13 +148,14 @@ Partial Friend Class Form1
 
     ''' <summary>
     ''' Reads nb bytes from adresse, one record of 5 bytes (7 when copie_42 or copie_pmidi) a
-    ''' command, as SComm1_OnComm takes them; a short result means the board fell silent.
+    ''' command, as SComm1_OnComm takes them; a short result means the board fell silent or the
+    ''' port is closed.
     ''' </summary>
     Function lire_memoire(ByVal memoire As String, ByVal adresse As Integer, ByVal nb As Integer) As String
         Dim lu As String = ""
         SComm1.InBufferCount = 0
         lect_carte = True
-        Do While lu.Length < nb
+        Do While lu.Length < nb And SComm1.PortOpen
             Dim taille_rec As Integer = Math.Min(If(copie_42 Or copie_pmidi, 7, 5), nb - lu.Length)
             SComm1.InputLen = CShort(taille_rec)
             SComm1.RThreshold = CShort(taille_rec)
@@ -170,7 +171,7 @@ Partial Friend Class Form1
     ''' <summary>
     ''' Writes octets from adresse in blocks of taille_bufferEm bytes, one answer each, with the
     ''' gauge and the time left in Text1. Returns "A" when all is written, or the first other
-    ''' answer ("B" no card, "C" outside the memory, "D" failed, "" silent).
+    ''' answer ("B" no card, "C" outside the memory, "D" failed, "" silent or the port closed).
     ''' </summary>
     Function ecrire_memoire(ByVal memoire As String, ByVal adresse As Integer, ByVal octets As String) As String
         Dim debut As Date = Date.Now
@@ -179,6 +180,7 @@ Partial Friend Class Form1
         gauge1.Value = 0
         nb_mots_emis = 0
         Do While nb_mots_emis < octets.Length
+            If Not SComm1.PortOpen Then Return ""
             bufferEm = octets.Substring(nb_mots_emis, Math.Min(taille_bufferEm, octets.Length - nb_mots_emis))
             SComm1.InBufferCount = 0
             SComm1.Output = "W" & memoire & Format(adresse + nb_mots_emis, "00000") & Format(bufferEm.Length, "00") & bufferEm

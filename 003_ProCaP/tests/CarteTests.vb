@@ -89,18 +89,25 @@ Public Class CarteTests
                      Connecter_et_convertir(f)
                      f.programmer.PerformClick()
                      Dim originale As Byte() = Carte()
+                     Dim lignes As Object() = f.Liste_tran.Items.Cast(Of Object)().ToArray()
                      f.Liste_tran.Items.Clear()
                      f.Titre.Text = ""
+                     ' 42 notes, left ticked by an earlier conversion, are not the copied layout.
+                     f.mode42.CheckState = CheckState.Checked
                      f.Copier_carte.PerformClick()
                      Assert.Equal("deux.mid", f.Titre.Text)
-                     Assert.Equal(4, f.Liste_tran.Items.Count)
+                     Assert.Equal(CheckState.Unchecked, f.mode42.CheckState)
+                     Assert.Equal(lignes, f.Liste_tran.Items.Cast(Of Object)().ToArray())
                      InsererCarte(1024)
                      f.programmer.PerformClick()
                      Assert.Equal(originale, Carte())
                      Dim sauve As String = Fichier("copie.mid")
+                     File.Delete(sauve)
                      RepondreFichier(f.SaveFileDialog1, sauve)
                      f.Sauve_midi.PerformClick()
-                     Assert.True(File.Exists(sauve))
+                     RepondreFichier(f.OpenFileDialog1, sauve)
+                     f.Ouvre_midi.PerformClick()
+                     Assert.Equal(lignes, f.Liste_tran.Items.Cast(Of Object)().ToArray())
                  End Sub)
     End Sub
 
@@ -172,6 +179,10 @@ Public Class CarteTests
                      AltTouche(f, Keys.T)
                      Assert.EndsWith("Modification du titre de A effectuée : Valse     ", f.service_message.Text)
                      Assert.Equal("Valse     ", Text.Encoding.ASCII.GetString(Carte(), 40, 10))
+                     ' With the card taken out, no title is read.
+                     File.Delete(Fichier("carte3.bin"))
+                     AltTouche(f, Keys.T)
+                     Assert.EndsWith("Modification du titre de A effectuée : ", f.service_message.Text)
                  End Sub)
     End Sub
 

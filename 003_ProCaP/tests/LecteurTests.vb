@@ -108,6 +108,16 @@ Public Class LecteurTests
                      AltTouche(p, Keys.E)
                      Assert.Contains("0880 : FF FF FF FF FF FF FF FF FF FF FF FF FF FF FF 00", ProCaP.Form6.DefInstance.Text1.Text)
                      Assert.Contains("0896 : 01 2C 3B FF", ProCaP.Form6.DefInstance.Text1.Text)
+                     ' The board unplugged while the window is open: each one says it failed.
+                     ArreterProgrammateur()
+                     Patienter(1000)
+                     AltTouche(p, Keys.O)
+                     Assert.Equal("Lecture impossible", ProCaP.Form5.DefInstance.Label2.Text)
+                     AltTouche(p, Keys.E)
+                     Assert.Equal("Lecture interrompue après 0 octets", ProCaP.Form6.DefInstance.Text1.Text)
+                     p.Check4.CheckState = CheckState.Checked
+                     p.Valider.PerformClick()
+                     Assert.EndsWith(" : échec de l'écriture dans le lecteur", f.service_message.Text)
                      ProCaP.Form5.DefInstance.Close()
                      ProCaP.Form6.DefInstance.Close()
                      p.Close()
