@@ -36,7 +36,6 @@ Partial Friend Class Form1
         ' A new conversion ends what a card copy left.
         copie_42 = False
         copie_pmidi = False
-        signature_copie = ""
 
         Sauve_params_reg()   'enregistrement des paramètres actuels
 

@@ -622,7 +622,7 @@ Partial Friend Class Form1
     ''' <summary>
     ''' The bytes of a card zone, as two-digit hex numbers separated by spaces: signature, line
     ''' count, the lines of Liste_tran, the P midi table where it applies, the end block and the
-    ''' title (padded, and handed back in titre_morceau). A copied card keeps its own signature.
+    ''' title (padded, and handed back in titre_morceau).
     ''' </summary>
     Function zone_carte(ByRef titre_morceau As String) As String
         Dim ligne_int As String
@@ -639,8 +639,8 @@ Partial Friend Class Form1
         ligne_int = ""
         ' The signature bytes depend on the mode and P_midi. relevement_n sets how many bytes are
         ' taken from each Liste_tran line: 7 in 42-note mode, 5 otherwise.
-        If mode42.CheckState = System.Windows.Forms.CheckState.Checked Or copie_42 Or copie_pmidi Then
-            If Not (P_midi Or copie_pmidi) Then
+        If mode42.CheckState = System.Windows.Forms.CheckState.Checked Then
+            If Not P_midi Then
                 tampon = "50 50 43 41 50"
             Else
                 tampon = "50 50 43 41 6D"
@@ -654,11 +654,10 @@ Partial Friend Class Form1
             End If
             relevement_n = 5
         End If
-        If signature_copie <> "" Then tampon = signature_copie
         zone &= " " & tampon
 
         ' Relevement du nombre de lignes a 5 chiffres -------------
-        If Not (P_midi Or copie_pmidi) Then
+        If Not P_midi Then
             ' The count is written as five ASCII digits, one byte per digit. Example: 123 gives
             ' "00123", written 30 30 31 32 33. A count above 99999 has six digits, and only the
             ' first five are kept.
@@ -696,7 +695,7 @@ Partial Friend Class Form1
 
             ' ecriture du fichier ------------------------------------
 
-            If P_midi Or copie_42 Or copie_pmidi Or mode42.CheckState = System.Windows.Forms.CheckState.Checked Then
+            If P_midi Or mode42.CheckState = System.Windows.Forms.CheckState.Checked Then
                 tampon = oct_c(0) & " " & oct_c(1) & " " & oct_c(2) & " " & oct_c(3) & " " & oct_c(4) & " " & oct_c(5) & " " & oct_c(6)
             Else
                 tampon = oct_c(0) & " " & oct_c(1) & " " & oct_c(2) & " " & oct_c(3) & " " & oct_c(4)
@@ -707,7 +706,7 @@ Partial Friend Class Form1
 
         ' écriture de la table des priorités midi --------------------------
 
-        If P_midi Or copie_pmidi Then
+        If P_midi Then
             ' The 16 channel slots default to 255. Each Liste_prgc line sets one slot, with a
             ' 1-based channel from 1 to 16 in columns 0-4 and the value in columns 6-10.
             Dim tabl_prgm(15) As Integer

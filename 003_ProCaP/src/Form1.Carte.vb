@@ -6,7 +6,6 @@ Partial Friend Class Form1
     ' octets), table P midi (25) s'il y a lieu, bloc de fin (10), titre (10). Effacée, elle est à FF.
     ' Signatures : PPCaP 29 notes, PPCap 32 notes, PPCAP 42 notes, PPCAm P midi.
     Const attente_carte As Integer = 30
-    Private signature_copie As String = ""
 
     ''' <summary>
     ''' Length of a zone from its first 10 bytes up to its end block, or -1 when it holds no tune.
@@ -170,17 +169,12 @@ Partial Friend Class Form1
         Dim debut As Integer = If(choixb.Checked, taille \ 2, 0)
         copie_42 = False
         copie_pmidi = False
-        signature_copie = ""
         Dim entete As String = lire_memoire("C", debut, 10)
         Dim longueur As Integer = longueur_zone(entete)
         If longueur < 0 Then
             service_message.AppendText(vbCrLf & "Le morceau " & If(choixb.Checked, "B", "A") & " est vide")
             Exit Sub
         End If
-        For Each c As Char In entete.Substring(0, 5)
-            signature_copie &= " " & Hex(AscW(c))
-        Next
-        signature_copie = signature_copie.Substring(1)
         copie_pmidi = entete.Substring(3, 2) = "Am"
         copie_42 = entete.Substring(3, 2) = "AP"
         ' The boxes follow the copied layout, as zone_carte and the MIDI save read them; their
