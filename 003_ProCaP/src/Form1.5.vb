@@ -123,7 +123,11 @@ Partial Friend Class Form1
             Call PP_MidiD()
         Catch When p_rc <> 0
             ' A file that is not MIDI, or is cut short, ends its batch here with the parser's word.
+            ' The records it has left go, and nothing is left to program or save, as at start.
             service_message.AppendText(vbCrLf & p_msg)
+            Liste_tran.Items.Clear()
+            programmer.Enabled = False
+            Sauve_midi.Enabled = False
             Me.Cursor = Cursors.Default
             skip_dialogue = False
             gene_multifich_emul = False

@@ -425,6 +425,9 @@ Partial Friend Class Form1
 			Dim orguestn As String
 			Dim marge As Integer
 			Dim valfield As String
+			' Liste_tran serves as the scratch list below: the card lines are kept and put back at the end.
+			Dim lignes_carte(Liste_tran.Items.Count - 1) As Object
+			Liste_tran.Items.CopyTo(lignes_carte, 0)
 			'##########Ecriture du fichier M2PC à l'écran : 5 codes sur 5 colonnes ####################
 			nom_f_midi = SaveFileDialog1.FileName
 			FileOpen(13, nom_f_midi, OpenMode.Binary, OpenAccess.Default, OpenShare.Default, -1)
@@ -727,6 +730,7 @@ Partial Friend Class Form1
 			Liste1.Sorted = True
 			Liste_tran.Items.Clear()
 			Liste_tran.Sorted = False
+			Liste_tran.Items.AddRange(lignes_carte)
 
 		End If
 	End Sub

@@ -185,19 +185,32 @@ Public Class ConversionTests
 
     <Fact>
     Public Sub Un_fichier_qui_n_est_pas_midi_est_refuse_et_le_suivant_se_convertit()
-        Executer(Sub(f)
-                     Dim texte As String = Fichier("texte.mid")
-                     File.WriteAllText(texte, "Ceci n'est pas un fichier midi")
-                     Ouvrir(f, texte)
-                     Assert.EndsWith("Midifile corrupt: header MThd not in file.", f.service_message.Text)
-                     Dim coupe As String = Fichier("coupe.mid")
-                     File.WriteAllBytes(coupe, File.ReadAllBytes(EcrireMidi("deux.mid", deux_notes)).Take(60).ToArray())
-                     Ouvrir(f, coupe)
-                     Assert.Contains("*** Midifile corrupt, unexpected EOF.", f.service_message.Text)
-                     Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
-                     Assert.Equal(4, Lignes(f).Length)
-                     Assert.Equal("deux.mid", f.Titre.Text)
-                 End Sub)
+        DemarrerProgrammateur(3)
+        Try
+            Executer(Sub(f)
+                         f.port.Text = "3"
+                         f.connexion()
+                         Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
+                         Dim seul = Lignes(f)
+                         Dim texte As String = Fichier("texte.mid")
+                         File.WriteAllText(texte, "Ceci n'est pas un fichier midi")
+                         Ouvrir(f, texte)
+                         Assert.EndsWith("Midifile corrupt: header MThd not in file.", f.service_message.Text)
+                         ' Three whole notes, then the end of the track cut off.
+                         Dim trois As Byte() = File.ReadAllBytes(EcrireMidi("trois.mid", New Integer() {0, 480, 1, 62, 100}, New Integer() {960, 480, 1, 65, 100}, New Integer() {1920, 480, 1, 69, 100}))
+                         Dim coupe As String = Fichier("coupe.mid")
+                         File.WriteAllBytes(coupe, trois.Take(trois.Length - 4).ToArray())
+                         Ouvrir(f, coupe)
+                         Assert.Contains("*** Midifile corrupt, unexpected EOF.", f.service_message.Text)
+                         Assert.False(f.programmer.Enabled)
+                         Assert.False(f.Sauve_midi.Enabled)
+                         Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
+                         Assert.Equal(seul, Lignes(f))
+                         Assert.Equal("deux.mid", f.Titre.Text)
+                     End Sub)
+        Finally
+            ArreterProgrammateur()
+        End Try
     End Sub
 
     <Fact>
@@ -260,6 +273,17 @@ Public Class ConversionTests
                      ' note + 128 for a start; then the end: one byte of delay, 128, the note.
                      Assert.Equal(Bin(3, 8) & "0" & Bin(16, 7) & Bin(224, 8) & Bin(60 + 128, 8) & Bin(120, 8) & Bin(128, 8) & Bin(60, 8), Lignes(f)(0))
                      Assert.Contains("Taille requise :  13 octets", f.service_message.Text)
+                     ' Two saves give the same bytes and leave the card lines as they were.
+                     Dim avant = Lignes(f)
+                     Dim sauves As New List(Of Byte())
+                     For Each nom In {"pm_PPCaP_PM.mid", "encore_PM.mid"}
+                         File.Delete(Fichier(nom))
+                         RepondreFichier(f.SaveFileDialog1, Fichier(nom))
+                         f.Sauve_midi.PerformClick()
+                         sauves.Add(File.ReadAllBytes(Fichier(nom)))
+                     Next
+                     Assert.Equal(sauves(0), sauves(1))
+                     Assert.Equal(avant, Lignes(f))
                  End Sub)
     End Sub
 End Class
