@@ -217,6 +217,18 @@ Friend Module Banc
         Return textes
     End Function
 
+    ' Two notes of half a second (120 steps of 1/240 s at 60 mm/s and 0.25 mm): C (60), then D (62)
+    ' half a second after its end.
+    Public ReadOnly deux_notes As Integer()() = {New Integer() {0, 480, 1, 60, 100}, New Integer() {960, 480, 1, 62, 100}}
+
+    ''' <summary>Connects to COM3, then converts deux.mid through Fichier > Ouvrir fichier Midi.</summary>
+    Public Sub Connecter_et_convertir(ByVal f As ProCaP.Form1)
+        f.port.Text = "3"
+        f.connexion()
+        RepondreFichier(f.OpenFileDialog1, EcrireMidi("deux.mid", deux_notes))
+        f.Ouvre_midi.PerformClick()
+    End Sub
+
     ''' <summary>
     ''' A format 1 MIDI file: a tempo track (500000 µs a quarter, 480 ticks a quarter), then one
     ''' track of notes given as (start tick, length in ticks, channel 1-16, note, velocity).

@@ -8,19 +8,9 @@ Public Class CarteTests
         ArreterProgrammateur()
     End Sub
 
-    Private Shared ReadOnly deux_notes As Integer()() = {New Integer() {0, 480, 1, 60, 100}, New Integer() {960, 480, 1, 62, 100}}
-
     Private Shared Function Carte() As Byte()
         Return File.ReadAllBytes(Fichier("carte3.bin"))
     End Function
-
-    ''' <summary>Connects, then converts deux.mid (29 notes) through Fichier > Ouvrir fichier Midi.</summary>
-    Private Shared Sub Connecter_et_convertir(ByVal f As ProCaP.Form1)
-        f.port.Text = "3"
-        f.connexion()
-        RepondreFichier(f.OpenFileDialog1, EcrireMidi("deux.mid", deux_notes))
-        f.Ouvre_midi.PerformClick()
-    End Sub
 
     ''' <summary>The bytes of the four lines of deux.mid, after the given start delay.</summary>
     Private Shared Function Lignes_deux_notes(ByVal delai As Integer) As Byte()

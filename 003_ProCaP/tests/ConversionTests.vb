@@ -22,10 +22,6 @@ Public Class ConversionTests
         Return f.Liste_tran.Items.Cast(Of String)().ToArray()
     End Function
 
-    ' Two notes of half a second (120 steps of 1/240 s at 60 mm/s and 0.25 mm): C (60), then D (62)
-    ' half a second after its end.
-    Private Shared ReadOnly deux_notes As Integer()() = {New Integer() {0, 480, 1, 60, 100}, New Integer() {960, 480, 1, 62, 100}}
-
     <Fact>
     Public Sub Un_fichier_midi_devient_les_lignes_29_notes_de_la_carte()
         Executer(Sub(f)
@@ -188,9 +184,7 @@ Public Class ConversionTests
         DemarrerProgrammateur(3)
         Try
             Executer(Sub(f)
-                         f.port.Text = "3"
-                         f.connexion()
-                         Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
+                         Connecter_et_convertir(f)
                          Dim seul = Lignes(f)
                          Dim texte As String = Fichier("texte.mid")
                          File.WriteAllText(texte, "Ceci n'est pas un fichier midi")
