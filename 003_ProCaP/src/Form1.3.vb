@@ -246,8 +246,8 @@ Partial Friend Class Form1
 	End Sub
 	''' <summary>
 	''' Indices 0 to 28 hold the 29-note scale. Indices 29 to 31 hold the three extra 32-note
-	''' pitches typed in note30 to note32, where CInt fails on non-numeric text. Indices 32 to 44
-	''' are 0, meaning unused.
+	''' pitches typed in note30 to note32, where Val reads an empty or non-numeric text as 0. Indices
+	''' 32 to 44 are 0, meaning unused.
 	''' </summary>
 	Public Sub Def_notes_base()
 
@@ -287,11 +287,11 @@ Partial Friend Class Form1
 		End If
 
 		' 1 param write in controls screen
-		numeros_midi_orgue(29) = CInt(note30.Text)
+		numeros_midi_orgue(29) = CInt(Val(note30.Text))
 		' 2 param write in controls screen
-		numeros_midi_orgue(30) = CInt(note31.Text)
+		numeros_midi_orgue(30) = CInt(Val(note31.Text))
 		' 3 param write in controls screen
-		numeros_midi_orgue(31) = CInt(note32.Text)
+		numeros_midi_orgue(31) = CInt(Val(note32.Text))
 		numeros_midi_orgue(32) = 0
 		numeros_midi_orgue(33) = 0
 		numeros_midi_orgue(34) = 0
@@ -358,13 +358,13 @@ Partial Friend Class Form1
 			numeros_midi_orgue(10) = 87
 			numeros_midi_orgue(11) = 88
 			numeros_midi_orgue(12) = 89
-			numeros_midi_orgue(13) = CInt(note30.Text)
+			numeros_midi_orgue(13) = CInt(Val(note30.Text))
 			' A zero optional note becomes 255, above the MIDI range 0 to 127, so the slot matches
 			' no incoming note.
 			If Val(note30.Text) = 0 Then numeros_midi_orgue(13) = 255
-			numeros_midi_orgue(14) = CInt(note31.Text)
+			numeros_midi_orgue(14) = CInt(Val(note31.Text))
 			If Val(note31.Text) = 0 Then numeros_midi_orgue(14) = 255
-			numeros_midi_orgue(15) = CInt(note32.Text)
+			numeros_midi_orgue(15) = CInt(Val(note32.Text))
 			If Val(note32.Text) = 0 Then numeros_midi_orgue(15) = 255
 			numeros_midi_orgue(16) = 48
 			numeros_midi_orgue(17) = 50

@@ -56,11 +56,11 @@ Partial Friend Class Form1
                         inpout.numeros_midi_orgue(12) = CShort(&H51S)
                         ' The percussion layout fills entries 0 to 44. The three optional notes
                         ' come from note30 to note32, and a value of 0 there is stored as 255.
-                        inpout.numeros_midi_orgue(13) = CInt(note30.Text)
+                        inpout.numeros_midi_orgue(13) = CInt(Val(note30.Text))
                         If Val(note30.Text) = 0 Then inpout.numeros_midi_orgue(13) = 255
-                        inpout.numeros_midi_orgue(14) = CInt(note31.Text)
+                        inpout.numeros_midi_orgue(14) = CInt(Val(note31.Text))
                         If Val(note31.Text) = 0 Then inpout.numeros_midi_orgue(14) = 255
-                        inpout.numeros_midi_orgue(15) = CInt(note32.Text)
+                        inpout.numeros_midi_orgue(15) = CInt(Val(note32.Text))
                         If Val(note32.Text) = 0 Then inpout.numeros_midi_orgue(15) = 255
                         inpout.numeros_midi_orgue(16) = CShort(&H23S)
                         inpout.numeros_midi_orgue(17) = CShort(&H24S)
@@ -200,8 +200,9 @@ Partial Friend Class Form1
             If Midi_channel(9).CheckState = CheckState.Checked Then Midi_channel(9).CheckState = CheckState.Unchecked
             If pseudoMidi.CheckState = CheckState.Checked Then pseudoMidi.CheckState = CheckState.Unchecked
         End If
-        ' The base note table is rebuilt whether the option was turned on or off.
-        Def_notes_base()
+        ' The base note table is rebuilt whether the option was turned on or off, unless
+        ' procap.ini defines the notes.
+        If Not mod_num_midi Then Def_notes_base()
 
         If programmer.Enabled Then
             programmer.Text = "Rafraichir"
@@ -282,6 +283,7 @@ Partial Friend Class Form1
             If ligne.StartsWith("##") Then
 
                 ligne_memo = ligne
+                mod_num_midi = True
                 ' The count sits at characters 3 and 4 of the marker line, so "## 31" gives 31.
                 ' That many lines of MIDI numbers must follow.
                 nb_notes_redef = CInt(Val(ligne.Substring(3, 2)))
@@ -301,7 +303,6 @@ Partial Friend Class Form1
                 note30.Text = CStr(inpout.numeros_midi_orgue(29))
                 note31.Text = CStr(inpout.numeros_midi_orgue(30))
                 note32.Text = CStr(inpout.numeros_midi_orgue(31))
-                mod_num_midi = True
             End If
         End If
         FileClose(4)
@@ -338,7 +339,8 @@ Partial Friend Class Form1
             Form2.DefInstance.Text3.Text = GetSetting("ProCaP", "Startup", "note32", "0")
             ' The stored text "0" or "1" is converted to a CheckState because strict typing is
             ' off.
-            Option32.CheckState = GetSetting("ProCaP", "Startup", "Option32", "0")
+            ' Notes defined in procap.ini set the 32 note option themselves.
+            If Not mod_num_midi Then Option32.CheckState = GetSetting("ProCaP", "Startup", "Option32", "0")
             mode42.CheckState = GetSetting("ProCaP", "Startup", "mode42", "0")
             pseudoMidi.CheckState = GetSetting("ProCaP", "Startup", "ModePmidi", "0")
             separe_note.Text = GetSetting("ProCaP", "Startup", "separe_note", "0")

@@ -132,6 +132,9 @@ Partial Friend Class Form1
             skip_dialogue = False
             gene_multifich_emul = False
             Return
+        Finally
+            ' The MIDI file, number 1, is closed even when the parse fails on a corrupt file.
+            FileClose(1)
         End Try
         '*** assemblage des événements externes (Timbre sur fichier LI ou Control changes sur fichiers PMidi)
         Liste1.Items.Clear() 'efface la ressource ajoutée lors de la dernière passe

@@ -18,6 +18,8 @@ Partial Friend Class Form1
 		Dim date_lue_valeur_ref As Double
 		Dim date_lue_valeur As Double
         Dim delta_date As Double
+        ' The longest delay of one line: 11 bits, or in 32-note mode 127 units of 16.
+        Dim delai_max As Double = 2047
 
         Dim prem_ligne As Boolean
         Dim num_piece_lue As String = ""
@@ -26,6 +28,7 @@ Partial Friend Class Form1
 		Liste_tran.Items.Clear()
 		date_lue_valeur_ref = -1
 		delta_date = 0
+		If Option32.CheckState = System.Windows.Forms.CheckState.Checked Then delai_max = 2032
 		nb_lignes = 0
 		
 		service_message.AppendText(vbCrLf & "Création du fichier carte")
@@ -113,22 +116,32 @@ Partial Friend Class Form1
                             End If
                         End If
                     End If
-                    If delta_date <= 2047 Then
+                    If delta_date <= delai_max Then
                         Liste_tran.Items.Add(ligne_tran_seq & liste_instants.ToString())
                         nb_lignes += 1
                     Else
                         ' At this point delta_date and ligne_tran_seq still describe the gap
-                        ' before the group just closed. The 11-bit delay field tops out at 2047,
-                        ' so a longer gap becomes filler lines of 2047 that repeat the previous
-                        ' state (ligne_sec), then one line with the remainder and the new state.
-                        ' Example: 5000 gives 2047, 2047, then 906.
-                        Do While delta_date > 2047
-                            ligne_tran_seq = inpout.Val2StrBin(2047, 11)
+                        ' before the group just closed. The delay field tops out at delai_max,
+                        ' so a longer gap becomes filler lines of delai_max that repeat the
+                        ' previous state (ligne_sec), then one line with the remainder and the new
+                        ' state. Example: 5000 gives 2047, 2047, then 906.
+                        Do While delta_date > delai_max
+                            If Option32.CheckState = System.Windows.Forms.CheckState.Checked Then
+                                ligne_tran_seq = "1" & inpout.Val2StrBin(127, 7)
+                            Else
+                                ligne_tran_seq = inpout.Val2StrBin(2047, 11)
+                            End If
                             Liste_tran.Items.Add((ligne_tran_seq) & (ligne_sec))
                             nb_lignes += 1
-                            delta_date = delta_date - 2047
+                            delta_date = delta_date - delai_max
                         Loop
-                        ligne_tran_seq = inpout.Val2StrBin(CInt(delta_date), 11)
+                        If Option32.CheckState <> System.Windows.Forms.CheckState.Checked Then
+                            ligne_tran_seq = inpout.Val2StrBin(CInt(delta_date), 11)
+                        ElseIf delta_date < 128 Then
+                            ligne_tran_seq = "0" & inpout.Val2StrBin(CInt(delta_date), 7)
+                        Else
+                            ligne_tran_seq = "1" & inpout.Val2StrBin(CInt(delta_date / 16), 7)
+                        End If
                         Liste_tran.Items.Add((ligne_tran_seq) & (liste_instants.ToString()))
                         nb_lignes += 1
                     End If
@@ -549,7 +562,13 @@ Partial Friend Class Form1
 
         If repSurSD.Checked Then
             ' Trouve le répertoire ------------------------------
-            repert_car_1 = Char.ToUpper(CChar(Titre.Text.Substring(0, 1)))
+            ' The folders are A to Z: an accented initial goes with its letter, and a title that
+            ' starts with no letter gets no emulator file.
+            repert_car_1 = Char.ToUpper(CChar(Titre.Text.Normalize(System.Text.NormalizationForm.FormD).Substring(0, 1)))
+            If Asc(repert_car_1) < 65 Or Asc(repert_car_1) > 90 Then
+                service_message.AppendText(vbCrLf & "Pas de fichier émulateur pour " & Titre.Text & " : le titre doit commencer par une lettre")
+                Exit Sub
+            End If
             nom_repertoire = mesdoc_dir & "\ProCaP II\Fichiers_emulateur\" & repert_car_1
 
             If System.IO.Directory.Exists(nom_repertoire) = False Then
@@ -604,9 +623,11 @@ Partial Friend Class Form1
 
         FileOpen(33, nom_fichier, OpenMode.Binary)
         Dim titre_morceau As String = ""
-        write_string(zone_carte(titre_morceau), 33)
-
-        FileClose(33)
+        Try
+            write_string(zone_carte(titre_morceau), 33)
+        Finally
+            FileClose(33)
+        End Try
 
         If repSurSD.Checked Then
             FileOpen(44, mesdoc_dir & "\ProCaP II\Fichiers_emulateur\Table_titres.txt", OpenMode.Append)

@@ -193,9 +193,10 @@ Partial Friend Class Form1
 					duree_org = duree_org + delta_orgue
 				End If
 
-				valtotab = inpout.Val2StrBin(CInt(duree_org), 14)
+				valtotab = inpout.Val2StrBin(CInt(duree_org), 21)
 				' Delta times up to 127 take one byte. Above that, two bytes: the high 7 of 14
 				' bits with the top bit set, then the low 7 bits. Example: 300 gives "82 2C".
+				' Above 16383 a third leading byte holds the top 7 of 21 bits.
 				If duree_org <= 127.0 Then
 
 					temp = CInt(duree_org).ToString("X")
@@ -203,15 +204,16 @@ Partial Friend Class Form1
 
 				Else
 
-					bits = "1" & valtotab.Substring(0, 7)
+					bits = "1" & valtotab.Substring(7, 7)
 					s1 = inpout.StrBin2Val(bits).ToString("X")
 
-					bits = valtotab.Substring(7, 7)
+					bits = valtotab.Substring(14, 7)
 					ms1 = inpout.StrBin2Val(bits).ToString("X")
 
 					If Len(ms1) = 1 Then ms1 = "0" & ms1
 
 					temp = s1 & " " & ms1
+					If duree_org > 16383.0 Then temp = inpout.StrBin2Val("1" & valtotab.Substring(0, 7)).ToString("X") & " " & temp
 				End If
 
 				If mode42.CheckState = System.Windows.Forms.CheckState.Checked Or copie_42 Or copie_pmidi Then
@@ -294,11 +296,16 @@ Partial Friend Class Form1
 
 #Region "Sauve_midi_Click"
 	Sub Sauve_midi_Click(eventSender As Object, eventArgs As EventArgs) Handles Sauve_midi.Click
-		If P_midi = False Then
-			Sauve_Imidi()
-		Else
-			Sauve_pmidi()
-		End If
+		' File 13 is closed even when the save fails, so that the next one can open it.
+		Try
+			If P_midi = False Then
+				Sauve_Imidi()
+			Else
+				Sauve_pmidi()
+			End If
+		Finally
+			FileClose(13)
+		End Try
 
 	End Sub
 #End Region
@@ -518,8 +525,9 @@ Partial Friend Class Form1
 				Else
 					Liste_tran.Items.Add(orguestn & temp & dltan & num_canal & valext)
 				End If
-				' Following 3-byte groups whose first byte is zero share the same time stamp.
-				Do While reprise_apres23 And (i < taille_fich)
+				' Following 3-byte groups whose first byte is zero share the same time stamp; fewer
+				' than three bytes left in the list make no group.
+				Do While reprise_apres23 And (i < taille_fich) And (i + 2 < Liste1.Items.Count)
 
 					For j As Integer = 0 To 2
 						tablo(j) = Liste1.Items(i + j)
@@ -764,6 +772,9 @@ Partial Friend Class Form1
         bits = "00 FF 58 04 04 02 18 08"
 		Call write_string(bits, 13)
         bits = "00 FF 51 03 07 A1 20"
+        Call write_string(bits, 13)
+        ' The track's instrument: a program change to instru on its channel.
+        bits = "00 C" & Hex(canal) & " " & instru
         Call write_string(bits, 13)
     End Sub
 

@@ -101,13 +101,13 @@ Friend Class Form9
 	
 	''' <summary>
 	''' This uses Form1's shared dialog, so the FilterIndex set by the caller applies here. It
-	''' returns whatever FileName the dialog holds after it closes.
+	''' returns the file chosen, or "" when the dialog is cancelled.
 	''' </summary>
 	Function nom_fich_params() As String
 		Form1.DefInstance.OpenFileDialog1.Filter = "Fichiers (*.sor)|*.sor|Fichiers (*.txt)|*.txt|Tous les fichiers (*.*)|*.*"
 		Form1.DefInstance.OpenFileDialog1.InitialDirectory = inpout.mesdoc_dir & "\ProCaP II\Params"
-		Form1.DefInstance.OpenFileDialog1.ShowDialog()
-		nom_fich_params = Form1.DefInstance.OpenFileDialog1.FileName
+		nom_fich_params = ""
+		If Form1.DefInstance.OpenFileDialog1.ShowDialog() = DialogResult.OK Then nom_fich_params = Form1.DefInstance.OpenFileDialog1.FileName
 	End Function
 	
 	Private Sub Check5_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Check5.CheckStateChanged
@@ -156,7 +156,7 @@ Friend Class Form9
 		ElseIf Val(Text1.Text) > 1 Then 
 			' The board receives n - 1, so "4" sends 3. MaxLength 2 caps n at 99. If Val gives 0,
 			' no branch runs, but the state below is still recorded.
-			Form1.DefInstance.prog_div((Text1.Text - 1))
+			Form1.DefInstance.prog_div((Val(Text1.Text) - 1))
 		End If
 		' The etat_ values keep what was last sent. valider_Click compares the controls with them
 		' so it resends only the groups that changed.
@@ -167,6 +167,8 @@ Friend Class Form9
 	End Sub
 	
 	Private Sub modif_ordre_relais()
+		' A table whose file was not chosen is not sent.
+		If Combo1.Text <> "Défaut" And fichin_relais = "" Then Exit Sub
 		If Combo1.Text = "Défaut" Then
 			Form1.DefInstance.efface_table_F9()
 		ElseIf Combo1.Text = "Table 29-32" Then 
@@ -223,6 +225,7 @@ Friend Class Form9
 	End Sub
 	
 	Private Sub modif_table_instrus()
+		If Combo2.Text = "Liste perso" And fichin_instrus = "" Then Exit Sub
 		If Combo2.Text = "Défaut" Then
 			Form1.DefInstance.efface_table_instrus_F9()
 		ElseIf Combo2.Text = "Liste perso" Then 

@@ -153,6 +153,7 @@ Module MidiD
         tempomicr = 0
         p_rc = 0
         p_msg = ""
+        boekleng = 0
         For c = 0 To 16
             For i = 0 To 127
                 notestart(c, i) = -1
@@ -497,12 +498,7 @@ Module MidiD
                                 fld1 = num
                                 getnum_sub()
                                 fld2 = num
-                                If fld1 > 127 Then
-                                    fld1 = fld1 - 128
-                                    seqn = fld1 * 128
-                                Else
-                                    seqn = 0
-                                End If
+                                seqn = fld1 * 256
                                 seqn = seqn + fld2
                                 writeseqn_sub()
                             Case 1 To 7
@@ -532,6 +528,7 @@ Module MidiD
                                 ' later tracks just have their 3 data bytes skipped.
                                 If formaat = 1 And curtrack > 0 Then
                                     bufinx = bufinx + 3
+                                    midipoint = midipoint + 3
                                 Else
                                     getnum_sub()
                                     ' 3-byte big-endian microseconds per quarter, read in place
@@ -606,10 +603,9 @@ Module MidiD
                                 minmaj = num
                                 writekeys_sub()
                             Case Else
-                                ' For a one-byte length, num still holds that length byte, so the
-                                ' meta data is skipped unread.
-                                bufinx = bufinx + num
-                                midipoint = midipoint + num
+                                ' The meta data, leng bytes, is skipped unread.
+                                bufinx = bufinx + leng
+                                midipoint = midipoint + leng
 
                         End Select
                 End Select
@@ -617,12 +613,12 @@ Module MidiD
 
         Loop
         FileClose(1)
-        ' The song length is written after the file name as a 5-digit field, so it must stay
-        ' within 0..99999 ms.
+        ' The song length is written after the file name as a 7-digit field, so it must stay
+        ' within 0..9999999 ms.
         recout = "HEAD ##10000 "
         coord = boekleng
         recout = recout + " " + p_filein
-        coord2scr_sub()
+        coord2scr7_sub()
         Form1.DefInstance.Liste_tran.Items.Add(recout)
         recout = "ENDF 9999999"
         Form1.DefInstance.Liste_tran.Items.Add(recout)
@@ -724,9 +720,13 @@ Module MidiD
     End Sub
     ''' <summary>
     ''' A note ends only when its last open note-on is released and the channel's sustain pedal is
-    ''' up. Otherwise notestart stays set until pedaaloff_sub ends it.
+    ''' up. Otherwise notestart stays set until pedaaloff_sub ends it. A note-off with no open
+    ''' note-on on its key is ignored.
     ''' </summary>
     Private Sub noteoff_sub()
+        If noterep(chan, Note) = 0 Then
+            Exit Sub
+        End If
         noterep(chan, Note) = noterep(chan, Note) - 1
         If noterep(chan, Note) > 0 Then
             Exit Sub
@@ -762,12 +762,12 @@ Module MidiD
         xend = xend + nbasemilsec
         xend = CLng(xend) \ 1
         vel = notevel(chan, Note)
-        ' Example: key 60 gives "C", and octave 60\12-2 = 3, so "C3". Str puts a leading space
-        ' before non-negative numbers, and the Substring removes it.
+        ' Example: key 60 gives "C", and octave 60\12-2 = 3, so "C3"; key 12 gives "C-1". The
+        ' Substring removes the leading space put before the number.
         int1 = Note Mod 12
         int2 = Note \ 12 - 2
         byte1 = nootnaam(int1)
-        byte2 = Str(int2)
+        byte2 = " " & CStr(int2)
         int3 = Len(byte2)
         byte2 = byte2.Substring(1, Math.Min(int3 - 1, byte2.Length - 1))
         nootchar = byte1 + byte2
@@ -797,6 +797,7 @@ Module MidiD
         coord = chan
         coord2scr_sub()
         coord = Note
+        coord2scr_sub()
         Form1.DefInstance.Liste_tran.Items.Add(recout)
     End Sub
     Private Sub writenote_sub()
@@ -861,6 +862,7 @@ Module MidiD
         coord = Note
         coord2scr_sub()
         coord = kaft
+        coord2scr_sub()
         Form1.DefInstance.Liste_tran.Items.Add(recout)
     End Sub
     ''' <summary>
@@ -888,6 +890,7 @@ Module MidiD
         noteend = deltatotaal
         For i = 0 To 127
             If (noterep(chan, i) = 0) And (notestart(chan, i) <> -1) Then
+                Note = i
                 klanknote_sub()
             End If
         Next

@@ -181,7 +181,8 @@ Friend Module Banc
     End Sub
 
     ''' <summary>
-    ''' Answers the next file dialog as a user would: types the names and clicks its button.
+    ''' Answers the next file dialog as a user would: types the names and clicks its button, or
+    ''' clicks Cancel when no name is given.
     ''' </summary>
     Public Sub RepondreFichier(ByVal dialogue As FileDialog, ByVal ParamArray noms As String())
         Dim reponse As New System.Windows.Forms.Timer()
@@ -190,6 +191,10 @@ Friend Module Banc
                                      Dim champ = CType(GetType(FileDialog).GetField("fileNameComboBox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialogue), ComboBox)
                                      If Not champ.Visible Then Exit Sub
                                      reponse.Stop()
+                                     If noms.Length = 0 Then
+                                         CType(GetType(FileDialog).GetField("cancelButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialogue), Button).PerformClick()
+                                         Exit Sub
+                                     End If
                                      champ.Text = If(noms.Length = 1, noms(0), String.Join(" ", Array.ConvertAll(noms, Function(n) """" & n & """")))
                                      CType(GetType(FileDialog).GetField("openSaveButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialogue), Button).PerformClick()
                                  End Sub
@@ -248,10 +253,17 @@ Friend Module Banc
             temps = e.Item1
         Next
         piste.AddRange(New Byte() {0, &HFF, &H2F, 0})
+        Return EcrirePiste(nom, piste.ToArray())
+    End Function
+
+    ''' <summary>
+    ''' The same file with the events of its second track given byte by byte, end of track included.
+    ''' </summary>
+    Public Function EcrirePiste(ByVal nom As String, ByVal piste As Byte()) As String
         Dim tempo As Byte() = {0, &HFF, &H51, 3, 7, &HA1, &H20, 0, &HFF, &H2F, 0}
         Dim octets As New List(Of Byte)(Text.Encoding.ASCII.GetBytes("MThd"))
         octets.AddRange(New Byte() {0, 0, 0, 6, 0, 1, 0, 2, 1, &HE0})
-        For Each p In {tempo, piste.ToArray()}
+        For Each p In {tempo, piste}
             octets.AddRange(Text.Encoding.ASCII.GetBytes("MTrk"))
             octets.AddRange(New Byte() {0, 0, CByte(p.Length >> 8), CByte(p.Length And 255)})
             octets.AddRange(p)

@@ -103,7 +103,9 @@ Public Class ConversionTests
     <Fact>
     Public Sub Les_fichiers_emulateur_vont_dans_un_repertoire_par_initiale()
         Executer(Sub(f)
-                     If Directory.Exists(Emulateur("V")) Then Directory.Delete(Emulateur("V"), True)
+                     For Each initiale In {"V", "E"}
+                         If Directory.Exists(Emulateur(initiale)) Then Directory.Delete(Emulateur(initiale), True)
+                     Next
                      File.Delete(Emulateur("Numeros_fichiers.txt"))
                      RepondreFenetre(GetType(ProCaP.Form3), Sub(choix)
                                                                 CType(choix, ProCaP.Form3).Option_repertoires.Checked = True
@@ -112,8 +114,11 @@ Public Class ConversionTests
                      f.gen_fich_emul.PerformClick()
                      Assert.True(f.RepSurSD.Checked)
                      Dim fin = RepondreMessage(DialogResult.OK)
-                     Ouvrir(f, EcrireMidi("valse.mid", deux_notes), EcrireMidi("vive.mid", deux_notes))
+                     Ouvrir(f, EcrireMidi("valse.mid", deux_notes), EcrireMidi("vive.mid", deux_notes), EcrireMidi("été.mid", deux_notes), EcrireMidi("2_valse.mid", deux_notes))
                      Assert.Single(fin)
+                     ' An accented initial goes with its letter; a title with no initial letter has no folder.
+                     Assert.True(File.Exists(Emulateur("E/F000.dat")))
+                     Assert.Contains("Pas de fichier émulateur pour 2_valse.mi : le titre doit commencer par une lettre", f.service_message.Text)
                      ' Liste_fichiers is sorted: valse.mid gets F000, vive.mid F001.
                      Assert.Equal("valse.mid ", Text.Encoding.ASCII.GetString(File.ReadAllBytes(Emulateur("V/F000.dat")), 40, 10))
                      Assert.Equal("vive.mid  ", Text.Encoding.ASCII.GetString(File.ReadAllBytes(Emulateur("V/F001.dat")), 40, 10))
@@ -208,6 +213,23 @@ Public Class ConversionTests
     End Sub
 
     <Fact>
+    Public Sub Un_long_meta_evenement_est_saute_et_un_long_morceau_garde_sa_duree()
+        Executer(Sub(f)
+                     Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
+                     Dim attendu = Lignes(f)
+                     ' The notes of deux.mid after a sequencer event of 128 bytes, whose length takes two bytes.
+                     Dim notes As Byte() = {0, &H90, 60, 100, &H83, &H60, &H80, 60, 0, &H83, &H60, &H90, 62, 100, &H83, &H60, &H80, 62, 0, 0, &HFF, &H2F, 0}
+                     Ouvrir(f, EcrirePiste("meta.mid", New Byte() {0, &HFF, &H7F, &H81, 0}.Concat(New Byte(127) {}).Concat(notes).ToArray()))
+                     Assert.Equal(attendu, Lignes(f))
+                     ' A note of two minutes (115200 ticks): the HEAD record gives the song 120000 ms.
+                     ProCaP.MidiD.p_filein = EcrirePiste("long.mid", New Byte() {0, &H90, 60, 100, &H87, &H84, 0, &H80, 60, 0, 0, &HFF, &H2F, 0})
+                     f.Liste_tran.Items.Clear()
+                     ProCaP.MidiD.PP_MidiD()
+                     Assert.EndsWith(" 0120000", Lignes(f).Single(Function(l) l.StartsWith("HEAD")))
+                 End Sub)
+    End Sub
+
+    <Fact>
     Public Sub A_propos_et_Alt_R_donnent_la_version_et_la_duree_des_relais()
         Executer(Sub(f)
                      Ouvrir(f, EcrireMidi("deux.mid", deux_notes))
@@ -234,7 +256,14 @@ Public Class ConversionTests
     <Fact>
     Public Sub Le_canal_10_seul_joue_les_percussions_en_42_notes()
         Executer(Sub(f)
-                     f.Midi_channel(9).CheckState = CheckState.Checked
+                     ' An optional note left empty is no note.
+                     f.note30.Text = ""
+                     Try
+                         f.Midi_channel(9).CheckState = CheckState.Checked
+                     Finally
+                         f.note30.Text = "0"
+                     End Try
+                     Assert.Equal(255, ProCaP.inpout.numeros_midi_orgue(13))
                      Assert.Equal(CheckState.Checked, f.mode42.CheckState)
                      Ouvrir(f, EcrireMidi("tambour.mid", New Integer() {0, 480, 10, 36, 100}, New Integer() {0, 480, 1, 60, 100}))
                      Assert.StartsWith("Pc", f.Titre.Text)
@@ -254,6 +283,15 @@ Public Class ConversionTests
                          Bin(2047, 11) & Zeros(29),
                          Bin(353, 11) & Zeros(22) & "1" & Zeros(6),
                          Bin(120, 11) & Zeros(29)}, Lignes(f))
+                     ' In 32 notes the one-byte delay holds 127 units of 16 at most: 2032, then 368.
+                     f.Option32.CheckState = CheckState.Checked
+                     Ouvrir(f, Fichier("loin.mid"))
+                     Assert.Equal(New String() {
+                         "1" & Bin(25, 7) & Zeros(26) & "1" & Zeros(5),
+                         "0" & Bin(120, 7) & Zeros(32),
+                         "1" & Bin(127, 7) & Zeros(32),
+                         "1" & Bin(23, 7) & Zeros(25) & "1" & Zeros(6),
+                         "0" & Bin(120, 7) & Zeros(32)}, Lignes(f))
                  End Sub)
     End Sub
 
@@ -278,6 +316,8 @@ Public Class ConversionTests
                      Next
                      Assert.Equal(sauves(0), sauves(1))
                      Assert.Equal(avant, Lignes(f))
+                     ' The track of channel 1 starts with its instrument, program 78 by default.
+                     Assert.Contains("00-C0-4E", BitConverter.ToString(sauves(0)))
                  End Sub)
     End Sub
 End Class

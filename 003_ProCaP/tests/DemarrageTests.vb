@@ -11,4 +11,23 @@ Public Class DemarrageTests
                                   ProCaP.inpout.numeros_midi_orgue.Take(29).ToArray())
                  End Sub)
     End Sub
+
+    <Fact>
+    Public Sub Les_notes_definies_dans_procap_ini_restent_celles_du_fichier()
+        Executer(Sub(f)
+                     Dim ini As String = Path.Combine(ProCaP.inpout.mesdoc_dir, "ProCaP II", "procap.ini")
+                     Dim origine As String() = File.ReadAllLines(ini)
+                     Dim notes As Integer() = Enumerable.Range(40, 31).ToArray()
+                     File.WriteAllLines(ini, origine.Concat({"## 31"}).Concat(notes.Select(Function(n) CStr(n))))
+                     Try
+                         Using g As New ProCaP.Form1()
+                             Assert.Equal(notes, ProCaP.inpout.numeros_midi_orgue.Take(31).ToArray())
+                             Assert.Equal(CheckState.Checked, g.Option32.CheckState)
+                         End Using
+                     Finally
+                         File.WriteAllLines(ini, origine)
+                         f.Def_notes_base()
+                     End Try
+                 End Sub)
+    End Sub
 End Class

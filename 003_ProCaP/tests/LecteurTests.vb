@@ -54,6 +54,10 @@ Public Class LecteurTests
                      Assert.Equal(CheckState.Checked, p.Check3.CheckState)
                      Assert.Equal("TX", p.Combo4.Text)
                      Assert.Equal("Aucun", p.Combo2.Text)
+                     ' A divisor typed with a stray letter counts as its number.
+                     p.Text1.Text = "5x"
+                     p.Valider.PerformClick()
+                     Assert.Equal(New Byte() {3, 4}, Eeprom().Skip(899).Take(2).ToArray())
                      p.Close()
                  End Sub)
     End Sub
@@ -69,6 +73,11 @@ Public Class LecteurTests
                      p.Valider.PerformClick()
                      Assert.Equal(CByte(1), Eeprom()(904))
                      Assert.Equal(Enumerable.Range(1, 32).Select(Function(n) CByte(n)).Concat(Enumerable.Repeat(CByte(255), 13)), Eeprom().Skip(906).Take(45))
+                     ' The choice of a list cancelled: nothing goes to the board.
+                     RepondreFichier(f.OpenFileDialog1)
+                     p.Combo2.SelectedIndex = 1
+                     p.Valider.PerformClick()
+                     Assert.Equal(CByte(255), Eeprom()(905))
                      p.Close()
                  End Sub)
     End Sub
