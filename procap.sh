@@ -20,13 +20,13 @@ case "${1:-}" in
     dotnet build ProCaP.slnx
     # The tests get a user of their own: documents folder, settings and ports.
     export HOME="$(mktemp -d)" MONO_IOMAP=all DOTNET_CLI_TELEMETRY_OPTOUT=1 DOTNET_NOLOGO=1
-    xvfb-run -a dotnet test --no-build 003_ProCaP/tests/ProCaP.Tests.vbproj \
+    xvfb-run -a dotnet test --no-build ProCaP/tests/ProCaP.Tests.vbproj \
       --logger "trx;LogFileName=resultats.trx" --results-directory "$PWD/TestResults"
     ;;
   start)
     installer
-    dotnet build 003_ProCaP/src/ProCaP.vbproj
-    [ -d "$HOME/ProCaP II" ] || cp -r "003_ProCaP/ProCaP II" "$HOME/ProCaP II"
+    dotnet build ProCaP/src/ProCaP.vbproj
+    [ -d "$HOME/ProCaP II" ] || cp -r "ProCaP/ProCaP II" "$HOME/ProCaP II"
     port="${2:-3}"
     python3 stubs/programmer.py --port "$port" & programmateur=$!
     trap 'kill $programmateur 2>/dev/null' EXIT
@@ -34,7 +34,7 @@ case "${1:-}" in
       [ -e "${PROCAP_PORTS:-${TMPDIR:-/tmp}/procap_ports}/COM$port" ] && break; sleep 0.1
     done
     if [ -n "${DISPLAY:-}" ]; then lanceur=(); else lanceur=(xvfb-run -a); fi
-    MONO_IOMAP=all "${lanceur[@]}" mono 003_ProCaP/src/bin/Debug/net48/ProCaP.exe
+    MONO_IOMAP=all "${lanceur[@]}" mono ProCaP/src/bin/Debug/net48/ProCaP.exe
     ;;
   *)
     sed -n '2,3p' "$0"; exit 1

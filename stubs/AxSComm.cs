@@ -1,5 +1,5 @@
 // STAND-IN for the SComm serial-port ActiveX control, which cannot be hosted here: there is no
-// COM, and Mono's AxHost cannot create its window (005_AxSCommLib keeps the real wrapper for COM
+// COM, and Mono's AxHost cannot create its window (AxSCommLib/src keeps the real wrapper for COM
 // hosts). This plain control keeps the wrapper's name and the members the program calls, and
 // hands the serial work on to the device file of the port: COM<n> in the ports folder named by
 // PROCAP_PORTS (default: <temp>/procap_ports). Mono's SerialPort cannot open a pseudo-terminal,

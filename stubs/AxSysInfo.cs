@@ -2,7 +2,7 @@
 // hosted here: there is no COM, and Mono's AxHost cannot create its window. This plain control
 // keeps the wrapper's name and events, and raises DeviceRemoveComplete when a device file
 // (COM<n>) goes away from the ports folder named by PROCAP_PORTS (default: <temp>/procap_ports).
-// It is compiled into 004_AxSysInfoLib, whose event multicaster calls its RaiseOn... members.
+// It is compiled into AxSysInfoLib, whose event multicaster calls its RaiseOn... members.
 namespace AxSysInfoLib {
     using System;
     using System.Collections.Generic;

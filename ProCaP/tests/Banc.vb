@@ -51,7 +51,7 @@ Friend Module Banc
                             Environment.SetEnvironmentVariable("PROCAP_PORTS", Ports)
                             Directory.CreateDirectory(Ports)
                             Dim docs As String = Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "ProCaP II")
-                            If Not Directory.Exists(docs) Then My.Computer.FileSystem.CopyDirectory(Path.Combine(Racine, "003_ProCaP", "ProCaP II"), docs)
+                            If Not Directory.Exists(docs) Then My.Computer.FileSystem.CopyDirectory(Path.Combine(Racine, "ProCaP", "ProCaP II"), docs)
                             ' The file dialogs of Mono open on the desktop folder.
                             Directory.CreateDirectory(Path.Combine(My.Computer.FileSystem.SpecialDirectories.MyDocuments, "Desktop"))
                             Dim f As ProCaP.Form1 = ProCaP.Form1.DefInstance
