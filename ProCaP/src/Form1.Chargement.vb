@@ -266,7 +266,7 @@ Partial Friend Class Form1
 		numeros_midi_orgue(10) = 67
 		numeros_midi_orgue(11) = 68
 		numeros_midi_orgue(12) = 69
-		numeros_midi_orgue(13) = taille_bufferEm
+		numeros_midi_orgue(13) = 70
 		numeros_midi_orgue(14) = 71
 		numeros_midi_orgue(15) = 72
 		numeros_midi_orgue(16) = 73
@@ -379,7 +379,7 @@ Partial Friend Class Form1
 			numeros_midi_orgue(26) = 67
 			numeros_midi_orgue(27) = 68
 			numeros_midi_orgue(28) = 69
-			numeros_midi_orgue(29) = taille_bufferEm
+			numeros_midi_orgue(29) = 70
 			numeros_midi_orgue(30) = 71
 			numeros_midi_orgue(31) = 72
 			numeros_midi_orgue(32) = 73
