@@ -150,10 +150,10 @@ Partial Friend Class Form1
                 If prem_ligne Then
                     If Not morceau_demo Then
                         ' The first delay is the initial-delay field converted into ticks of
-                        ' pas_ech. Example: 2000 / 10 gives 200.
-                        delta_date = Int(delai_init.Text / Val(pas_ech.Text))
+                        ' Pas_ech. Example: 2000 / 10 gives 200.
+                        delta_date = Int(Delai_init.Text / Val(Pas_ech.Text))
                     Else
-                        delta_date = Int(delai_init_demo.Text / Val(pas_ech.Text))
+                        delta_date = Int(Delai_init_demo.Text / Val(Pas_ech.Text))
                     End If
                 Else
                     delta_date = date_lue_valeur - date_lue_valeur_ref
@@ -320,7 +320,7 @@ Partial Friend Class Form1
         Dim valeur_priorite As String = "0"
         Dim delta_date As Double = 0
         Dim valeur_date_lue As Double = 0
-        Dim valeur_ref As Double = Int(delai_init.Text / Val(pas_ech.Text))
+        Dim valeur_ref As Double = Int(Delai_init.Text / Val(Pas_ech.Text))
         Dim prem_ligne As Boolean = True
         Dim rupt_de_serie As Boolean = False
         Dim num_IN As Integer
@@ -560,7 +560,7 @@ Partial Friend Class Form1
         Dim c_t As String = ""
 
 
-        If repSurSD.Checked Then
+        If RepSurSD.Checked Then
             ' Trouve le répertoire ------------------------------
             ' The folders are A to Z: an accented initial goes with its letter, and a title that
             ' starts with no letter gets no emulator file.
@@ -629,7 +629,7 @@ Partial Friend Class Form1
             FileClose(33)
         End Try
 
-        If repSurSD.Checked Then
+        If RepSurSD.Checked Then
             FileOpen(44, mesdoc_dir & "\ProCaP II\Fichiers_emulateur\Table_titres.txt", OpenMode.Append)
             PrintLine(44, repert_car_1 & "/F" & c_t & ".dat      " & titre_morceau & "     " & nom_midi_complet)
             FileClose(44)
@@ -647,7 +647,7 @@ Partial Friend Class Form1
     ''' </summary>
     Function zone_carte(ByRef titre_morceau As String) As String
         Dim ligne_int As String
-        Dim nume_fichier_st As String
+        Dim octet_titre As String
         Dim nume_lig As Integer
         Dim relevement_n As Integer
         Dim byte_c(7) As Integer
@@ -750,15 +750,15 @@ Partial Friend Class Form1
             tampon = "50 50 00 00 00 00 00 00 00 00"
             zone &= " " & tampon
 
-            Dim nom_fich_str As String
+            Dim octet_prgm As String
             Dim canal_prgm As Integer
             Do Until canal_prgm > 15
-                nom_fich_str = CStr(Hex(tabl_prgm(canal_prgm)))
-                If Len(nom_fich_str) = 1 Then
-                    nom_fich_str = "0" & nom_fich_str
+                octet_prgm = CStr(Hex(tabl_prgm(canal_prgm)))
+                If Len(octet_prgm) = 1 Then
+                    octet_prgm = "0" & octet_prgm
                 End If
 
-                zone &= " " & nom_fich_str
+                zone &= " " & octet_prgm
 
                 canal_prgm += 1
                 ' Index 9 is skipped, so 15 bytes are written, for channels 1-9 and 11-16.
@@ -785,8 +785,8 @@ Partial Friend Class Form1
 
 
         For compt_car = 0 To 9 Step 1
-            nume_fichier_st = CStr(Hex(Asc(titre_morceau.Substring(compt_car, 1))))
-            zone &= " " & nume_fichier_st
+            octet_titre = CStr(Hex(Asc(titre_morceau.Substring(compt_car, 1))))
+            zone &= " " & octet_titre
         Next compt_car
 
 

@@ -426,7 +426,7 @@ Partial Friend Class Form1
 			Dim decalage, decalage_en_cours As Double
 			Dim ms, msld, bits, num_str, bin_tran As String
 			Dim marqueur_t5 As Integer
-			Dim num_canal As String
+			Dim num_piece As String
 			Dim reprise_apres23, valident, dans_block_apres23 As Boolean
 			Dim cbarres() As String
 			Dim orguestn As String
@@ -493,7 +493,7 @@ Partial Friend Class Form1
 					bin_tran = tablo(1).Substring(4, 4)
 					orguestn = Format$(inpout.StrBin2Val(bin_tran), "00") & " "
 					bin_tran = tablo(2).Substring(1, 7)
-					num_canal = Format$(inpout.StrBin2Val(bin_tran), "000") & " "
+					num_piece = Format$(inpout.StrBin2Val(bin_tran), "000") & " "
 					If tablo(2).Substring(0, 1) = 1 Then
 						valext = "ON"
 					Else
@@ -508,7 +508,7 @@ Partial Friend Class Form1
 					bin_tran = tablo(2).Substring(4, 4)
 					orguestn = Format$(inpout.StrBin2Val(bin_tran), "00") & " "
 					bin_tran = tablo(3).Substring(1, 7)
-					num_canal = Format$(inpout.StrBin2Val(bin_tran), "000") & " "
+					num_piece = Format$(inpout.StrBin2Val(bin_tran), "000") & " "
 					If tablo(3).Substring(0, 1) = 1 Then
 						valext = "ON"
 					Else
@@ -520,10 +520,10 @@ Partial Friend Class Form1
 
 				' A number field of 2 is not listed; it marks the next event at the same time as a
 				' program change.
-				If num_canal = 2 Then
+				If num_piece = 2 Then
 					dans_orgue = True
 				Else
-					Liste_tran.Items.Add(orguestn & temp & dltan & num_canal & valext)
+					Liste_tran.Items.Add(orguestn & temp & dltan & num_piece & valext)
 				End If
 				' Following 3-byte groups whose first byte is zero share the same time stamp; fewer
 				' than three bytes left in the list make no group.
@@ -539,7 +539,7 @@ Partial Friend Class Form1
 						bin_tran = tablo(1).Substring(4, 4)
 						orguestn = Format$(inpout.StrBin2Val(bin_tran), "00") & " "
 						bin_tran = tablo(2).Substring(1, 7)
-						num_canal = Format$(inpout.StrBin2Val(bin_tran), "000") & " "
+						num_piece = Format$(inpout.StrBin2Val(bin_tran), "000") & " "
 						If tablo(2).Substring(0, 1) = 1 Then
 							valext = "ON"
 						Else
@@ -548,12 +548,12 @@ Partial Friend Class Form1
 						If dans_orgue Then
 							valext = "PC"
 							dans_orgue = False
-							Liste_tran.Items.Add(orguestn & temp & dltan & num_canal & valext)
+							Liste_tran.Items.Add(orguestn & temp & dltan & num_piece & valext)
 						Else
-							If num_canal = 2 Then
+							If num_piece = 2 Then
 								dans_orgue = True
 							Else
-								Liste_tran.Items.Add(orguestn & temp & dltan & num_canal & valext)
+								Liste_tran.Items.Add(orguestn & temp & dltan & num_piece & valext)
 							End If
 						End If
 						i = i + 3
@@ -847,7 +847,7 @@ Partial Friend Class Form1
 
     End Sub
 
-    Private Sub ListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Liste_fichiers.SelectedIndexChanged
+    Private Sub Liste_fichiers_SelectedIndexChanged(sender As Object, e As EventArgs) Handles Liste_fichiers.SelectedIndexChanged
 
     End Sub
 

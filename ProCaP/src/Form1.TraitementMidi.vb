@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports System.Media
 Imports System.IO
-Imports AxSCOMMLib
+Imports AxSCommLib
 
 
 Partial Friend Class Form1
