@@ -77,8 +77,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_PortOpen", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			bool rVal = (bool)ocx.PortOpen;
-			return rVal;
+			return ocx.PortOpen;
 		}
 
 		public virtual string get_Version()
@@ -87,8 +86,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_Version", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			string rVal = (string)ocx.Version;
-			return rVal;
+			return ocx.Version;
 		}
 
 		public virtual bool get_OverlappedIO()
@@ -97,8 +95,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_OverlappedIO", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			bool rVal = (bool)ocx.OverlappedIO;
-			return rVal;
+			return ocx.OverlappedIO;
 		}
 
 		public virtual Byte get_EOFChar()
@@ -107,8 +104,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_EOFChar", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			Byte rVal = (Byte)ocx.EOFChar;
-			return rVal;
+			return ocx.EOFChar;
 		}
 
 		public virtual Byte get_EvtChar()
@@ -117,8 +113,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_EvtChar", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			Byte rVal = (Byte)ocx.EvtChar;
-			return rVal;
+			return ocx.EvtChar;
 		}
 
 		public virtual bool get_CDHolding()
@@ -127,8 +122,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_CDHolding", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			bool rVal = (bool)ocx.CDHolding;
-			return rVal;
+			return ocx.CDHolding;
 		}
 
 		public virtual bool get_CTSHolding()
@@ -137,8 +131,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_CTSHolding", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			bool rVal = (bool)ocx.CTSHolding;
-			return rVal;
+			return ocx.CTSHolding;
 		}
 
 		public virtual bool get_DSRHolding()
@@ -147,8 +140,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_DSRHolding", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			bool rVal = (bool)ocx.DSRHolding;
-			return rVal;
+			return ocx.DSRHolding;
 		}
 
 		public virtual short get_CTSTimeout()
@@ -157,8 +149,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_CTSTimeout", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.CTSTimeout;
-			return rVal;
+			return ocx.CTSTimeout;
 		}
 
 		public virtual short get_DSRTimeout()
@@ -167,8 +158,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_DSRTimeout", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.DSRTimeout;
-			return rVal;
+			return ocx.DSRTimeout;
 		}
 
 		public virtual short get_CDTimeout()
@@ -177,8 +167,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_CDTimeout", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.CDTimeout;
-			return rVal;
+			return ocx.CDTimeout;
 		}
 
 		public virtual short get_CommPort()
@@ -187,8 +176,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_CommPort", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.CommPort;
-			return rVal;
+			return ocx.CommPort;
 		}
 
 		public virtual string get_CommName()
@@ -197,8 +185,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_CommName", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			string rVal = (string)ocx.CommName;
-			return rVal;
+			return ocx.CommName;
 		}
 
 		/// <summary>
@@ -210,8 +197,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_CommEvent", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			EVENTTYPES rVal = (EVENTTYPES)ocx.CommEvent;
-			return rVal;
+			return ocx.CommEvent;
 		}
 
 		public virtual int get_CommID()
@@ -220,8 +206,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_CommID", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			int rVal = (int)ocx.CommID;
-			return rVal;
+			return ocx.CommID;
 		}
 
 		public virtual bool get_DTREnable()
@@ -230,8 +215,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_DTREnable", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			bool rVal = (bool)ocx.DTREnable;
-			return rVal;
+			return ocx.DTREnable;
 		}
 
 		public virtual bool get_EOFEnable()
@@ -240,8 +224,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_EOFEnable", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			bool rVal = (bool)ocx.EOFEnable;
-			return rVal;
+			return ocx.EOFEnable;
 		}
 
 		public virtual bool get_EvtCharEnable()
@@ -250,8 +233,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_EvtCharEnable", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			bool rVal = (bool)ocx.EvtCharEnable;
-			return rVal;
+			return ocx.EvtCharEnable;
 		}
 
 		public virtual FLOWTYPES get_Handshaking()
@@ -260,8 +242,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_Handshaking", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			FLOWTYPES rVal = (FLOWTYPES)ocx.Handshaking;
-			return rVal;
+			return ocx.Handshaking;
 		}
 
 		/// <summary>
@@ -274,8 +255,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_InBufferCount", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.InBufferCount;
-			return rVal;
+			return ocx.InBufferCount;
 		}
 
 		public virtual short get_InBufferSize()
@@ -284,8 +264,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_InBufferSize", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.InBufferSize;
-			return rVal;
+			return ocx.InBufferSize;
 		}
 
 		public virtual short get_InputLen()
@@ -294,8 +273,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_InputLen", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.InputLen;
-			return rVal;
+			return ocx.InputLen;
 		}
 
 		public virtual INPUTMODES get_InputMode()
@@ -304,8 +282,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_InputMode", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			INPUTMODES rVal = (INPUTMODES)ocx.InputMode;
-			return rVal;
+			return ocx.InputMode;
 		}
 
 		public virtual bool get_NullDiscard()
@@ -314,8 +291,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_NullDiscard", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			bool rVal = (bool)ocx.NullDiscard;
-			return rVal;
+			return ocx.NullDiscard;
 		}
 
 		public virtual short get_OutBufferCount()
@@ -324,8 +300,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_OutBufferCount", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.OutBufferCount;
-			return rVal;
+			return ocx.OutBufferCount;
 		}
 
 		public virtual short get_OutBufferSize()
@@ -334,8 +309,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_OutBufferSize", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.OutBufferSize;
-			return rVal;
+			return ocx.OutBufferSize;
 		}
 
 		public virtual string get_ParityReplace()
@@ -344,8 +318,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_ParityReplace", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			string rVal = (string)ocx.ParityReplace;
-			return rVal;
+			return ocx.ParityReplace;
 		}
 
 		public virtual short get_RThreshold()
@@ -354,8 +327,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_RThreshold", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.RThreshold;
-			return rVal;
+			return ocx.RThreshold;
 		}
 
 		public virtual bool get_RTSEnable()
@@ -364,8 +336,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_RTSEnable", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			bool rVal = (bool)ocx.RTSEnable;
-			return rVal;
+			return ocx.RTSEnable;
 		}
 
 		public virtual string get_Settings()
@@ -374,8 +345,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_Settings", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			string rVal = (string)ocx.Settings;
-			return rVal;
+			return ocx.Settings;
 		}
 
 		public virtual short get_SThreshold()
@@ -384,8 +354,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_SThreshold", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			short rVal = (short)ocx.SThreshold;
-			return rVal;
+			return ocx.SThreshold;
 		}
 
 		///<include file='AxSComm.MethodInterfaces.Input.doc.xml' path='doc/MethodInterfaces/Method[@name="Input()"]/*' />
@@ -397,8 +366,7 @@ namespace AxSCommLib
 			}
 			// This is returned as a plain object, so callers must cast it to whatever the control
 			// supplies.
-			System.Object rVal = (System.Object)ocx.Input;
-			return rVal;
+			return ocx.Input;
 		}
 
 		///<include file='AxSComm.MethodInterfaces.Output.doc.xml' path='doc/MethodInterfaces/Method[@name="Output()"]/*' />
@@ -408,8 +376,7 @@ namespace AxSCommLib
 			{
 				throw new AxHost.InvalidActiveXStateException("get_Output", AxHost.ActiveXInvokeKind.MethodInvoke);
 			}
-			System.Object rVal = (System.Object)ocx.Output;
-			return rVal;
+			return ocx.Output;
 		}
 
 		///<include file='AxSComm.AxSCommEventMulticasterClass.doc.xml' path='doc/AxSCommEventMulticasterClass/node[@name="CreateSink"]/*' />

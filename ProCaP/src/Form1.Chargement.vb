@@ -227,8 +227,6 @@ Partial Friend Class Form1
 
 		Lect_params_click()
 
-		Dim l_pos As Integer = Me.Location.X + 50
-		Dim t_pos As Integer = Me.Location.Y - 150
 		Form9.DefInstance.Show()
 	End Sub
 	Private Sub active_outils_on()

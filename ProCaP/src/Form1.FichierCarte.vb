@@ -687,7 +687,7 @@ Partial Friend Class Form1
             ligne_int = Format(taille_fich, "00000")
         End If
         For compt_car = 0 To 4 Step 1
-            oct_c(compt_car) = CStr(Hex(Asc(ligne_int.Substring(compt_car * 1, 1))))
+            oct_c(compt_car) = Hex(Asc(ligne_int.Substring(compt_car * 1, 1)))
         Next compt_car
 
         ' ecriture des 5 octets du nombre de ligne ---------------
@@ -753,7 +753,7 @@ Partial Friend Class Form1
             Dim octet_prgm As String
             Dim canal_prgm As Integer
             Do Until canal_prgm > 15
-                octet_prgm = CStr(Hex(tabl_prgm(canal_prgm)))
+                octet_prgm = Hex(tabl_prgm(canal_prgm))
                 If Len(octet_prgm) = 1 Then
                     octet_prgm = "0" & octet_prgm
                 End If
@@ -785,7 +785,7 @@ Partial Friend Class Form1
 
 
         For compt_car = 0 To 9 Step 1
-            octet_titre = CStr(Hex(Asc(titre_morceau.Substring(compt_car, 1))))
+            octet_titre = Hex(Asc(titre_morceau.Substring(compt_car, 1)))
             zone &= " " & octet_titre
         Next compt_car
 

@@ -41,19 +41,19 @@ Partial Friend Class Form1
                         mode42.CheckState = CheckState.Checked
                         mode42.Enabled = False
                         Option32.CheckState = CheckState.Unchecked
-                        inpout.numeros_midi_orgue(0) = CShort(&H44S)
-                        inpout.numeros_midi_orgue(1) = CShort(&H45S)
-                        inpout.numeros_midi_orgue(2) = CShort(&H46S)
-                        inpout.numeros_midi_orgue(3) = CShort(&H47S)
-                        inpout.numeros_midi_orgue(4) = CShort(&H48S)
-                        inpout.numeros_midi_orgue(5) = CShort(&H49S)
-                        inpout.numeros_midi_orgue(6) = CShort(&H4AS)
-                        inpout.numeros_midi_orgue(7) = CShort(&H4BS)
-                        inpout.numeros_midi_orgue(8) = CShort(&H4CS)
-                        inpout.numeros_midi_orgue(9) = CShort(&H4DS)
-                        inpout.numeros_midi_orgue(10) = CShort(&H4ES)
-                        inpout.numeros_midi_orgue(11) = CShort(&H4FS)
-                        inpout.numeros_midi_orgue(12) = CShort(&H51S)
+                        inpout.numeros_midi_orgue(0) = &H44S
+                        inpout.numeros_midi_orgue(1) = &H45S
+                        inpout.numeros_midi_orgue(2) = &H46S
+                        inpout.numeros_midi_orgue(3) = &H47S
+                        inpout.numeros_midi_orgue(4) = &H48S
+                        inpout.numeros_midi_orgue(5) = &H49S
+                        inpout.numeros_midi_orgue(6) = &H4AS
+                        inpout.numeros_midi_orgue(7) = &H4BS
+                        inpout.numeros_midi_orgue(8) = &H4CS
+                        inpout.numeros_midi_orgue(9) = &H4DS
+                        inpout.numeros_midi_orgue(10) = &H4ES
+                        inpout.numeros_midi_orgue(11) = &H4FS
+                        inpout.numeros_midi_orgue(12) = &H51S
                         ' The percussion layout fills entries 0 to 44. The three optional notes
                         ' come from note30 to note32, and a value of 0 there is stored as 255.
                         inpout.numeros_midi_orgue(13) = CInt(Val(note30.Text))
@@ -62,35 +62,35 @@ Partial Friend Class Form1
                         If Val(note31.Text) = 0 Then inpout.numeros_midi_orgue(14) = 255
                         inpout.numeros_midi_orgue(15) = CInt(Val(note32.Text))
                         If Val(note32.Text) = 0 Then inpout.numeros_midi_orgue(15) = 255
-                        inpout.numeros_midi_orgue(16) = CShort(&H23S)
-                        inpout.numeros_midi_orgue(17) = CShort(&H24S)
-                        inpout.numeros_midi_orgue(18) = CShort(&H26S)
-                        inpout.numeros_midi_orgue(19) = CShort(&H27S)
-                        inpout.numeros_midi_orgue(20) = CShort(&H28S)
-                        inpout.numeros_midi_orgue(21) = CShort(&H29S)
-                        inpout.numeros_midi_orgue(22) = CShort(&H2AS)
-                        inpout.numeros_midi_orgue(23) = CShort(&H2BS)
-                        inpout.numeros_midi_orgue(24) = CShort(&H2CS)
-                        inpout.numeros_midi_orgue(25) = CShort(&H2DS)
-                        inpout.numeros_midi_orgue(26) = CShort(&H2ES)
-                        inpout.numeros_midi_orgue(27) = CShort(&H2FS)
-                        inpout.numeros_midi_orgue(28) = CShort(&H30S)
-                        inpout.numeros_midi_orgue(29) = CShort(&H31S)
-                        inpout.numeros_midi_orgue(30) = CShort(&H32S)
-                        inpout.numeros_midi_orgue(31) = CShort(&H33S)
-                        inpout.numeros_midi_orgue(32) = CShort(&H35S)
-                        inpout.numeros_midi_orgue(33) = CShort(&H36S)
-                        inpout.numeros_midi_orgue(34) = CShort(&H37S)
-                        inpout.numeros_midi_orgue(35) = CShort(&H38S)
-                        inpout.numeros_midi_orgue(36) = CShort(&H39S)
-                        inpout.numeros_midi_orgue(37) = CShort(&H3BS)
-                        inpout.numeros_midi_orgue(38) = CShort(&H3CS)
-                        inpout.numeros_midi_orgue(39) = CShort(&H3DS)
-                        inpout.numeros_midi_orgue(40) = CShort(&H3ES)
-                        inpout.numeros_midi_orgue(41) = CShort(&H3FS)
-                        inpout.numeros_midi_orgue(42) = CShort(&H40S)
-                        inpout.numeros_midi_orgue(43) = CShort(&H42S)
-                        inpout.numeros_midi_orgue(44) = CShort(&H43S)
+                        inpout.numeros_midi_orgue(16) = &H23S
+                        inpout.numeros_midi_orgue(17) = &H24S
+                        inpout.numeros_midi_orgue(18) = &H26S
+                        inpout.numeros_midi_orgue(19) = &H27S
+                        inpout.numeros_midi_orgue(20) = &H28S
+                        inpout.numeros_midi_orgue(21) = &H29S
+                        inpout.numeros_midi_orgue(22) = &H2AS
+                        inpout.numeros_midi_orgue(23) = &H2BS
+                        inpout.numeros_midi_orgue(24) = &H2CS
+                        inpout.numeros_midi_orgue(25) = &H2DS
+                        inpout.numeros_midi_orgue(26) = &H2ES
+                        inpout.numeros_midi_orgue(27) = &H2FS
+                        inpout.numeros_midi_orgue(28) = &H30S
+                        inpout.numeros_midi_orgue(29) = &H31S
+                        inpout.numeros_midi_orgue(30) = &H32S
+                        inpout.numeros_midi_orgue(31) = &H33S
+                        inpout.numeros_midi_orgue(32) = &H35S
+                        inpout.numeros_midi_orgue(33) = &H36S
+                        inpout.numeros_midi_orgue(34) = &H37S
+                        inpout.numeros_midi_orgue(35) = &H38S
+                        inpout.numeros_midi_orgue(36) = &H39S
+                        inpout.numeros_midi_orgue(37) = &H3BS
+                        inpout.numeros_midi_orgue(38) = &H3CS
+                        inpout.numeros_midi_orgue(39) = &H3DS
+                        inpout.numeros_midi_orgue(40) = &H3ES
+                        inpout.numeros_midi_orgue(41) = &H3FS
+                        inpout.numeros_midi_orgue(42) = &H40S
+                        inpout.numeros_midi_orgue(43) = &H42S
+                        inpout.numeros_midi_orgue(44) = &H43S
 
                         If option32N.Enabled = False Then option32N.Enabled = True
                         Form2.DefInstance.Text = "Notes optionnelles percussions"
@@ -318,8 +318,8 @@ Partial Friend Class Form1
         SaveSetting("ProCaP", "Startup", "Option32", CStr(CInt(Option32.CheckState)))
         SaveSetting("ProCaP", "Startup", "mode42", CStr(CInt(mode42.CheckState)))
         SaveSetting("ProCaP", "Startup", "ModePmidi", CStr(CInt(pseudoMidi.CheckState)))
-        SaveSetting("ProCaP", "Startup", "separe_note", CStr(separe_note.Text))
-        SaveSetting("ProCaP", "Startup", "aligne_note", CStr(aligne_note.Text))
+        SaveSetting("ProCaP", "Startup", "separe_note", separe_note.Text)
+        SaveSetting("ProCaP", "Startup", "aligne_note", aligne_note.Text)
         ' The width is stored in twips at 15 per pixel and divided by 15 when read back. The
         ' default 7815 gives 521 pixels.
         SaveSetting("ProCaP", "Startup", "largeur_fenetre", CStr(Me.Width * 15))

@@ -324,7 +324,7 @@ Partial Friend Class Form1
         ll = Len(chaine)
         For i = 1 To ll Step 3
             sost = chaine.Substring((i - 1), 2)
-            bb = Chr(inpout.dec(sost)).ToString
+            bb = Chr(inpout.dec(sost))
             FilePut(nfich, bb)
             ad_fich_midi += 1
             nb_oct_midi += 1
@@ -344,7 +344,7 @@ Partial Friend Class Form1
         ll = Len(chaine)
         For i = 1 To ll Step 3
             sost = chaine.Substring((i - 1), 2)
-            car = Chr(inpout.dec(sost)).ToString
+            car = Chr(inpout.dec(sost))
             FilePut(nfich, car, ad)
             ad += 1
         Next i
@@ -354,7 +354,7 @@ Partial Friend Class Form1
         ll = Len(chaine)
         For i = 1 To ll Step 3
             sost = chaine.Substring((i - 1), 2)
-            car = Chr(inpout.dec(sost)).ToString
+            car = Chr(inpout.dec(sost))
             FilePut(nfich, car, ad)
             ad += 1
         Next i
@@ -724,7 +724,7 @@ Partial Friend Class Form1
 			Call fin_piste(False, vtype)
 
 			' Track count written to byte 12, the low byte of the header's track count.
-			car = Chr(marge).ToString
+			car = Chr(marge)
                 FilePut(13, car, 12)
 
 

@@ -138,7 +138,7 @@ namespace SCommLib
             // FindConnectionPoint fails if the container does not support this IID, and the
             // failure propagates out of add_OnComm.
             m_ConnectionPointContainer.FindConnectionPoint(ref revarGUID, out connectionPoint);
-            m_ConnectionPoint = ((ComTypes.IConnectionPoint)(connectionPoint));
+            m_ConnectionPoint = connectionPoint;
             m_aEventSinkHelpers = new System.Collections.ArrayList();
         }
         

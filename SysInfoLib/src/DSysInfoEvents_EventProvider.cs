@@ -40,7 +40,7 @@ namespace SysInfoLib
             // the COM connection point rules, sinks later passed to Advise on it must support that
             // same interface.
             this.m_ConnectionPointContainer.FindConnectionPoint(ref riid, out ppCP);
-            this.m_ConnectionPoint = (IConnectionPoint) ppCP;
+            this.m_ConnectionPoint = ppCP;
             // Each Init starts a fresh list, because the previous one was dropped when the last
             // remove released the connection.
             this.m_aEventSinkHelpers = new ArrayList();
